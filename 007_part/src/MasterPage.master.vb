@@ -1,0 +1,4 @@
+Partial Class MasterPage_master
+    Inherits System.Web.UI.MasterPage
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class Support_Support
+    Inherits System.Web.UI.Page
+
+End Class

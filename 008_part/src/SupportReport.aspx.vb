@@ -1,0 +1,86 @@
+Imports TelleVan
+
+Partial Class SupportReport
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If (Not Page.IsPostBack) Then
+            ' A type's GUID is fixed for the class, so every report carries the same SupportID.
+            Dim t1$ = GetType(SupportReport).GUID.ToString
+            Me.txtSupportID.Text = t1
+        End If
+    End Sub
+
+    Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        Dim st$ = "SupportID: " & Me.txtSupportID.Text & vbNewLine
+        st &= "Datum & Zeit des Fehlers: " & Me.txtZeit.Text & vbNewLine & vbNewLine
+
+        Dim doc As New Xml.XmlDocument
+        Dim c_settingsGlobal As New cSettingsGlobal
+        Dim xmlfile As String = Global_Settings._app_path & "/VisendoFaxServer.xml"
+        ' Without the settings file, nothing is sent and the page shows no message.
+        If Not System.IO.File.Exists(xmlfile) Then
+            'Konnte die Datei "VisendoFaxServer.xml" nicht mehr finden.
+            'Bitte gehen Sie in Einstellungen und versuchen Sie erneut, den FaxServer zu verbinden.
+        Else
+            doc.Load(xmlfile)
+            Dim xmlfilevorhanden As Boolean = System.IO.File.Exists(xmlfile)
+
+            If xmlfilevorhanden = False Then Exit Sub
+
+            c_settingsGlobal.loadsettings(doc)
+
+            Dim JournalLogAusgabeLevel As String = String.Empty
+            ' A LogLevel outside 0 to 2 leaves the level text empty in the report.
+            Select Case c_settingsGlobal.LogLevel
+                Case 0
+                    JournalLogAusgabeLevel = "Standard"
+                Case 1
+                    JournalLogAusgabeLevel = "Detail"
+                Case 2
+                    JournalLogAusgabeLevel = "Maximum"
+            End Select
+            Dim c_settingssender As New cSettingsSender
+            c_settingssender.loadSettings(doc)
+            st &= "Logging-Level Detail: " & JournalLogAusgabeLevel & vbNewLine
+
+            st &= "Fehlerbeschreibung:" & vbNewLine & vbNewLine
+            st &= Me.txtMessagetext.Text
+
+            Dim sendfrom$ = String.Empty
+            If Not (Me.txtfrom.Text = "") Then sendfrom = Me.txtfrom.Text
+
+            Dim mm As New Net.Mail.MailMessage(sendfrom, "support@faxvendor.example", "FaxServer2007 Support Report", st)
+            Dim smtp As New Net.Mail.SmtpClient(c_settingssender.SMTPName, c_settingssender.SMTPPort)
+
+            ' An older Support.zip is deleted before zipping; if the delete fails, the error is
+            ' ignored and the old file stays.
+            If System.IO.File.Exists(Global_Settings.Installationpath & "/Support.zip") Then
+                Try
+                    Dim fs As System.Security.AccessControl.FileSecurity = System.IO.File.GetAccessControl(Global_Settings.Installationpath & "/Support.zip")
+                    System.IO.File.Delete(Global_Settings.Installationpath & "/Support.zip")
+
+                Catch ex As Exception
+                End Try
+
+            End If
+
+            Dim f As New CreateZipFile.MainForm
+
+            ' Any failure while zipping, attaching or sending is caught and dropped, so Label2 is
+            ' shown only after Send returns without error.
+            Try
+                f.ZipIt()
+
+                mm.Attachments.Add(New Net.Mail.Attachment(Global_Settings.Installationpath & "/Support.zip"))
+                smtp.Send(mm)
+                System.Threading.Thread.Sleep(100)
+                Me.Label2.Visible = True
+
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
+End Class
