@@ -140,7 +140,7 @@ Partial Public Class Adressen
         xmldoc.Load(sysglobal.AddressbookListPath & "\LanmetorFaxAddressbook.xml")
         ''get the id
 
-        Dim xmladdress As Xml.XmlNode
+        Dim xmladdress As System.Xml.XmlNode
         Dim xmlAtt As XmlAttribute
         ''create a new node
         xmladdress = xmldoc.CreateNode(XmlNodeType.Element, "", "Address", "")

@@ -26,7 +26,7 @@ Public Class MainForm
         Dim s As ZipInputStream = New ZipInputStream(File.OpenRead(targetfilepath))
         fz.ExtractZip(targetfilepath, Path.GetDirectoryName(targetfilepath) & "\", "")
 
-        ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(fs, outStream)
+        ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(fs, outStream, False)
 
         fs.Close()
         outStream.Flush()
