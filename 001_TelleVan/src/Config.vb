@@ -32,7 +32,7 @@ Public Class Config
                     MsgBox("No Fax Server installed")
                 End Try
             Else
-                _path = _app_path
+                _path = _app_path & "\"
             End If
         End If
 
@@ -42,9 +42,9 @@ Public Class Config
 
     Public Shared Function getDatabaseType() As String
         If _DatabaseType = String.Empty Then
-            If File.Exists(_app_path + "LanmetorFaxServer.xml") Then
+            If File.Exists(getFaxServerFolder() + "VisendoFaxServer.xml") Then
 
-                Dim reader As New XmlTextReader(_app_path + "LanmetorFaxServer.xml")
+                Dim reader As New XmlTextReader(getFaxServerFolder() + "VisendoFaxServer.xml")
 
                 Do While (reader.Read())
 
@@ -68,7 +68,7 @@ Public Class Config
     Public Shared Function getDatabase() As String
         If _SQLServerName = String.Empty Then
 
-            Dim reader As New XmlTextReader(getFaxServerFolder() & "LanmetorFaxServer.xml")
+            Dim reader As New XmlTextReader(getFaxServerFolder() & "VisendoFaxServer.xml")
 
             Do While (reader.Read())
 
@@ -85,8 +85,8 @@ Public Class Config
 
     Public Shared Function getConnectionString() As String
 
-        If getDatabaseType() = "SQL_Server" Then
-            Return "server=" + _SQLServerName + ";Initial Catalog=" + _DBName + ";User ID=" + _SQLUser + ";Password=" + _SQLPass
+        If getDatabaseType() = "SQL_SERVER" Then
+            Return "server=" + getDatabase() + ";Initial Catalog=" + getDatabaseName() + ";User ID=" + getDatabaseuser() + ";Password=" + getDatabasepass()
         Else
             Return _DBName
         End If
@@ -94,7 +94,7 @@ Public Class Config
     End Function
 
     Public Shared Function getADOConnectionstring() As String
-        If getDatabaseType() = "SQL_Server" Then
+        If getDatabaseType() = "SQL_SERVER" Then
             Dim myBuilder As New SqlClient.SqlConnectionStringBuilder
 
             myBuilder.DataSource = Config.getDatabase
@@ -117,7 +117,7 @@ Public Class Config
 
     Public Shared Function getDatabaseuser() As String
         If _SQLUser = String.Empty Then
-            Dim reader As New XmlTextReader(getFaxServerFolder() & "LanmetorFaxServer.xml")
+            Dim reader As New XmlTextReader(getFaxServerFolder() & "VisendoFaxServer.xml")
 
             Do While (reader.Read())
 
@@ -132,7 +132,7 @@ Public Class Config
 
     Public Shared Function getDatabasepass() As String
         If _SQLPass = String.Empty Then
-            Dim reader As New XmlTextReader(getFaxServerFolder() & "LanmetorFaxServer.xml")
+            Dim reader As New XmlTextReader(getFaxServerFolder() & "VisendoFaxServer.xml")
 
             Do While (reader.Read())
 
@@ -148,9 +148,9 @@ Public Class Config
     Public Shared Function getDatabaseName() As String
         If _DBName = String.Empty Then
 
-            If File.Exists(getFaxServerFolder() & "LanmetorFaxServer.xml") Then
+            If File.Exists(getFaxServerFolder() & "VisendoFaxServer.xml") Then
 
-                Dim reader As New XmlTextReader(getFaxServerFolder() & "LanmetorFaxServer.xml")
+                Dim reader As New XmlTextReader(getFaxServerFolder() & "VisendoFaxServer.xml")
 
                 Do While (reader.Read())
 

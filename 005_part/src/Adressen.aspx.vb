@@ -32,7 +32,7 @@ Partial Public Class Adressen
         Dim xmldoc As New XmlDocument
         Dim sysglobal As New TelleVan.cSettingsGlobal
 
-        xmlfile = _app_path & "\LanmetorFaxServer.xml"
+        xmlfile = _app_path & "\VisendoFaxServer.xml"
 
         ' Without the settings file the grid is left unbound and the caller's row check fills in
         ' the blank row.
@@ -127,7 +127,7 @@ Partial Public Class Adressen
         Dim xmldoc As New XmlDocument
         Dim sysglobal As New TelleVan.cSettingsGlobal
 
-        xmlfile = _app_path & "\LanmetorFaxServer.xml"
+        xmlfile = _app_path & "\VisendoFaxServer.xml"
 
         If Not System.IO.File.Exists(xmlfile) Then Exit Sub
 
@@ -206,7 +206,7 @@ Partial Public Class Adressen
                     Dim xmldoc As New XmlDocument
                     Dim sysglobal As New TelleVan.cSettingsGlobal
 
-                    xmlfile = _app_path & "\LanmetorFaxServer.xml"
+                    xmlfile = _app_path & "\VisendoFaxServer.xml"
 
                     If Not System.IO.File.Exists(xmlfile) Then Exit Sub
 
@@ -299,7 +299,7 @@ Partial Public Class Adressen
         Dim xmldoc As New XmlDocument
         Dim sysglobal As New TelleVan.cSettingsGlobal
 
-        xmlfile = _app_path & "\LanmetorFaxServer.xml"
+        xmlfile = _app_path & "\VisendoFaxServer.xml"
 
         If Not System.IO.File.Exists(xmlfile) Then Exit Sub
 
