@@ -33,7 +33,9 @@
           </asp:TemplateField>
           <asp:BoundField DataField="Servername" HeaderText="Servername" />
           <asp:BoundField DataField="Port" HeaderText="Port" />
-          <asp:ImageField DataImageUrlField="Status" DataImageUrlFormatString="~/images/{0}" HeaderText="Status" />
+          <asp:TemplateField HeaderText="Status">
+            <ItemTemplate><asp:Image ID="StatusImage" runat="server" ImageUrl='<%# "~/images/" + Eval("Status") %>' /></ItemTemplate>
+          </asp:TemplateField>
           <asp:TemplateField HeaderText="Aktion">
             <ItemTemplate><asp:Button ID="Button1" runat="server" CausesValidation="false" Text='<%# Eval("[4]") %>' OnClick="ChangeServiceStatus" /></ItemTemplate>
           </asp:TemplateField>

@@ -260,9 +260,9 @@ Partial Public Class Server
         Next
 
         Dim Tree As TreeView = Master.FindControl("TreeView2")
+        Tree.DataBind()
         Dim knoten As TreeNode = Tree.Nodes(0).ChildNodes(0)
         knoten.Text = knoten.Text & " - " & Global_Settings.StoredData.CurrentServer
-        Tree.DataBind()
 
     End Sub
 

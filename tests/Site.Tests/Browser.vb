@@ -43,9 +43,9 @@ Public Class Browser
         Return Post(all)
     End Function
 
-    ''' <summary>The full name of the form field whose name ends with the given part.</summary>
+    ''' <summary>The full name of the form field or postback target whose name ends with the given part.</summary>
     Public Function FieldName(part As String) As String
-        For Each m As Match In Regex.Matches(Html, "name=""([^""]*" & Regex.Escape(part) & ")""")
+        For Each m As Match In Regex.Matches(Html, "(?:name=""|__doPostBack\(&#39;)([^""&]*" & Regex.Escape(part) & ")(?:""|&#39;)")
             Return m.Groups(1).Value
         Next
         Throw New InvalidOperationException("no field " & part & " on " & Url)
@@ -151,6 +151,7 @@ Public Class Browser
             End Using
             Url = address
             Html = Encoding.UTF8.GetString(Body)
+            If Environment.GetEnvironmentVariable("BROWSER_DUMP") IsNot Nothing Then IO.File.WriteAllText(Environment.GetEnvironmentVariable("BROWSER_DUMP"), Html)
             Return Html
         Next
         Throw New InvalidOperationException("too many redirects")
