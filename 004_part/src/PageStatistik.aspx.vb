@@ -61,7 +61,7 @@ Partial Class cPageStatistik
             iMonat = "0" & iMonat
         End If
 
-        Dim fiZiel As New System.IO.FileInfo(Global_Settings._app_path & "\Reports\")
+        Dim fiZiel As New System.IO.FileInfo(Global_Settings._app_path & "\Reports\" & iTag & iMonat & ".xml")
 
         If System.IO.File.Exists(fiZiel.FullName) = False Then
         Else
