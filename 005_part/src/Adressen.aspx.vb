@@ -248,10 +248,10 @@ Partial Public Class Adressen
             buf = DirectCast(row.FindControl("CheckBox1"), CheckBox)
             ' "&nbsp;" is what GridView renders for an empty cell, so such rows are skipped like
             ' empty ones.
-            If buf.Checked AndAlso row.Cells(5).Text <> String.Empty AndAlso row.Cells(5).Text <> "&nbsp;" Then
+            If buf.Checked AndAlso row.Cells(4).Text <> String.Empty AndAlso row.Cells(4).Text <> "&nbsp;" Then
                 ' Numbers are joined with semicolons. Example: two checked rows give "123;456".
                 If SBCheckedFaxNr.ToString <> String.Empty Then SBCheckedFaxNr.Append(";")
-                SBCheckedFaxNr.Append(row.Cells(5).Text)
+                SBCheckedFaxNr.Append(row.Cells(4).Text)
             End If
         Next
 

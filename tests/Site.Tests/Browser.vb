@@ -51,6 +51,11 @@ Public Class Browser
         Throw New InvalidOperationException("no field " & part & " on " & Url)
     End Function
 
+    ''' <summary>The value the page gives the input whose name ends with the given part.</summary>
+    Public Function InputValue(part As String) As String
+        Return FormValues()(FieldName(part))
+    End Function
+
     Public Function Text() As String
         Return WebUtility.HtmlDecode(Regex.Replace(Regex.Replace(Html, "<script.*?</script>", "", RegexOptions.Singleline), "<[^>]*>", " "))
     End Function
