@@ -27,7 +27,7 @@ mkdir -p "$RUN_DIR"
 RUN_DIR=$(realpath "$RUN_DIR")
 INSTALL=$RUN_DIR/install
 SITE=$INSTALL/WebAdmin
-rm -rf "$INSTALL" "$RUN_DIR/registry" "$RUN_DIR/nginx" "$RUN_DIR/mail" "$RUN_DIR/logs"
+rm -rf "$INSTALL" "${INSTALL}Support" "$RUN_DIR/registry" "$RUN_DIR/nginx" "$RUN_DIR/mail" "$RUN_DIR/logs"
 mkdir -p "$INSTALL/jobs" "$INSTALL/Reports" "$RUN_DIR/nginx/tmp" "$RUN_DIR/mail" "$RUN_DIR/logs"
 ./build.sh "$SITE" >"$RUN_DIR/logs/build.log" || { cat "$RUN_DIR/logs/build.log"; exit 1; }
 

@@ -80,6 +80,8 @@ Partial Class SupportReport
 
             Catch ex As Exception
             End Try
+            ' Closes the attachment, so the next report can write Support.zip again.
+            mm.Attachments.Dispose()
         End If
     End Sub
 

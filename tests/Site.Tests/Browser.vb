@@ -156,7 +156,6 @@ Public Class Browser
             End Using
             Url = address
             Html = Encoding.UTF8.GetString(Body)
-            If Environment.GetEnvironmentVariable("BROWSER_DUMP") IsNot Nothing Then IO.File.WriteAllText(Environment.GetEnvironmentVariable("BROWSER_DUMP"), Html)
             Return Html
         Next
         Throw New InvalidOperationException("too many redirects")

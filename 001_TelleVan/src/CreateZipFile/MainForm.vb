@@ -54,9 +54,9 @@ Public Class MainForm
         'Kopiert alle *.xml-Dateien in den Ordner '/support'.
         For Each xmlFile In System.IO.Directory.GetFiles(Global_Settings._app_path)
             If xmlFile.ToLower.EndsWith(".xml") Then
-                ' The part kept starts at the last backslash, so "C:\app\a.xml" gives "\a.xml" and
-                ' can be appended to the folder path directly.
-                Dim copy_file As String = Microsoft.VisualBasic.Right(xmlFile, xmlFile.Length - xmlFile.LastIndexOf("\"))
+                ' The file name with a leading backslash, so "C:\app\a.xml" gives "\a.xml" and can be
+                ' appended to the folder path directly.
+                Dim copy_file As String = "\" & Path.GetFileName(xmlFile)
                 ' File.Copy without overwrite throws if Support still holds a file with the same
                 ' name.
                 System.IO.File.Copy(xmlFile, foldername & copy_file)
@@ -65,7 +65,7 @@ Public Class MainForm
 
         'Kopiert alle Dateien aus dem 'Logs'-Ordner in den 'Logs'-Ordner, der sich im Ordner '/support' befindet.
         For Each logFile In System.IO.Directory.GetFiles(Global_Settings._app_path & "\Logs")
-            Dim copy_file As String = Microsoft.VisualBasic.Right(logFile, logFile.Length - logFile.LastIndexOf("\"))
+            Dim copy_file As String = "\" & Path.GetFileName(logFile)
             System.IO.File.Copy(logFile, foldername & "\Logs" & copy_file)
         Next
 
