@@ -9,7 +9,7 @@ if ! command -v mono >/dev/null || ! command -v fastcgi-mono-server4 >/dev/null 
   apt-get update -qq && apt-get install -y -qq mono-devel mono-fastcgi-server4 nginx-light curl openssl >/dev/null || exit 1
 fi
 dotnet build FaxServerWeb.slnx -c Release -nologo -v q || exit 1
-runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472)/xunit.console.exe
+runner=$(dotnet nuget locals global-packages -l | sed "s/^[^:]*: *//")xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
 results=$PWD/run-tests/results
 rm -rf "$results"; mkdir -p "$results"
 for t in CSharpParts TelleVan; do
