@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class DataAccess
     Public ConnectionString As String
-    Public Connection As SqlConnection
+    Private Connection As SqlConnection
 
     Public Sub ConnectDatabase()
         Connection = New SqlConnection(ConnectionString)

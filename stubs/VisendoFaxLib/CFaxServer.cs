@@ -12,13 +12,11 @@ namespace VisendoFaxLib
 	public class CFaxServer
 	{
 		private string fileType;
-		private string user;
 		private byte[] document;
 
 		public void InitConnection(string fileType, string user, string time)
 		{
 			this.fileType = fileType;
-			this.user = user;
 		}
 
 		public void SendFile(byte[] document)
