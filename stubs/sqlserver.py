@@ -86,18 +86,6 @@ def read_value(data, pos):
             raw = data[pos:pos + size]
             pos += size
         return raw.decode("utf-16-le" if text else "latin-1"), pos
-    if kind == 0x63:  # NTEXT
-        pos += 4 + 5
-        size = struct.unpack_from("<I", data, pos)[0]
-        pos += 4
-        return data[pos:pos + size].decode("utf-16-le"), pos + size
-    if kind == 0x26:  # INTN
-        pos += 1
-        size = data[pos]
-        pos += 1
-        if size == 0:
-            return None, pos
-        return int.from_bytes(data[pos:pos + size], "little", signed=True), pos + size
     raise ValueError("parameter type 0x%02X is not supported" % kind)
 
 
