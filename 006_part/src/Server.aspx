@@ -1,7 +1,7 @@
 <%@ Page Language="C#" MasterPageFile="~/MasterPage.master" AutoEventWireup="false" Inherits="Server" Title="Server" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
 <asp:UpdatePanel ID="UpdatePanel1" runat="server"><ContentTemplate>
-  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal">
+  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal" RenderingMode="Table">
     <Items>
       <asp:MenuItem Text="Server hinzufügen" Value="0" />
       <asp:MenuItem Text="Serverliste" Value="1" />

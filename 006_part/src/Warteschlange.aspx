@@ -3,7 +3,7 @@
 <asp:UpdatePanel ID="UpdatePanel1" runat="server">
   <Triggers><asp:PostBackTrigger ControlID="GVJobs" /></Triggers>
   <ContentTemplate>
-  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal" OnMenuItemClick="Menu1_MenuItemClick">
+  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal" RenderingMode="Table" OnMenuItemClick="Menu1_MenuItemClick">
     <Items><asp:MenuItem Text="Aktualisieren" Value="0" /></Items>
   </asp:Menu>
   <asp:GridView ID="GVJobs" runat="server" AutoGenerateColumns="false" OnSelectedIndexChanged="GVAdresses_SelectedIndexChanged">

@@ -1,7 +1,7 @@
 <%@ Page Language="C#" MasterPageFile="~/MasterPage.master" AutoEventWireup="false" Inherits="SupportReport" Title="Fehlerbericht" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
 <asp:UpdatePanel ID="UpdatePanel1" runat="server"><ContentTemplate>
-  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal" DataSourceID="SiteMapDataSource1" />
+  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal" RenderingMode="Table" DataSourceID="SiteMapDataSource1" />
   <asp:Label ID="Label6" runat="server" Text="Fehlerbericht an den Support" /><br />
   <asp:Label ID="lbl_Supportid" runat="server" Text="Support-ID" AssociatedControlID="txtSupportID" /> <asp:TextBox ID="txtSupportID" runat="server" ReadOnly="true" /><br />
   <asp:Label ID="lbl_fromemail" runat="server" Text="Ihre E-Mail" AssociatedControlID="txtfrom" /> <asp:TextBox ID="txtfrom" runat="server" />
