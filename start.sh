@@ -95,7 +95,7 @@ start nginx nginx -c "$RUN_DIR/nginx/nginx.conf" -p "$RUN_DIR/nginx"
 
 url=http://127.0.0.1:$WEB_PORT/
 for i in $(seq 1 120); do
-  code=$(curl -s -o "$RUN_DIR/logs/first.html" -w '%{http_code}' -u "${USERS%% *}" "${url}Default.aspx" || true)
+  code=$(curl -s -o /dev/null -w '%{http_code}' -u "${USERS%% *}" "${url}Default.aspx" || true)
   case $code in 000|502|504) ;; *) break;; esac
   sleep 1
 done

@@ -39,13 +39,10 @@ class Handler(socketserver.StreamRequestHandler):
         if headers.get("expect", "").lower() == "100-continue":
             self.wfile.write(b"HTTP/1.1 100 Continue\r\n\r\n")
         body = self.rfile.read(int(headers.get("content-length", "0")))
-        try:
-            reply, status = '<?xml version="1.0"?>' + answer(body), "200 OK"
-        except ET.ParseError:
-            reply, status = '<?xml version="1.0"?><methodResponse><fault><faultString>bad request</faultString></fault></methodResponse>', "400 Bad Request"
+        reply = '<?xml version="1.0"?>' + answer(body)
         data = reply.encode("utf-8")
-        self.wfile.write(("HTTP/1.1 %s\r\nContent-Type: text/xml\r\nContent-Length: %d\r\nConnection: close\r\n\r\n"
-                          % (status, len(data))).encode("ascii") + data)
+        self.wfile.write(("HTTP/1.1 200 OK\r\nContent-Type: text/xml\r\nContent-Length: %d\r\nConnection: close\r\n\r\n"
+                          % len(data)).encode("ascii") + data)
 
 
 socketserver.ThreadingTCPServer.allow_reuse_address = True

@@ -174,8 +174,6 @@ class Handler(socketserver.BaseRequestHandler):
                 except (sqlite3.Error, ValueError, IndexError, struct.error) as problem:
                     reply = error(str(problem))
                 self.send(reply)
-            elif kind == 0x06:  # attention
-                self.send(done(0x20))
 
 
 if os.path.exists(DB):
