@@ -12,14 +12,16 @@ Partial Class FaxSender
     Inherits System.Web.UI.Page
 
     ''' <summary>
-    ''' Fills the defaults: two dial attempts, the current server time and any numbers taken from
-    ''' the address book.
+    ''' Fills the defaults on the first load: two dial attempts, the current server time and any
+    ''' numbers taken from the address book.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
-        txtAmount.Text = "2"
-        txtTime.Text = System.DateTime.Now.ToString
-        If Not Global_Settings._FaxNumbersOutofAddressbook = String.Empty Then
-            txtNumber.Text = Global_Settings._FaxNumbersOutofAddressbook
+        If Not Page.IsPostBack Then
+            txtAmount.Text = "2"
+            txtTime.Text = System.DateTime.Now.ToString
+            If Not Global_Settings._FaxNumbersOutofAddressbook = String.Empty Then
+                txtNumber.Text = Global_Settings._FaxNumbersOutofAddressbook
+            End If
         End If
 
     End Sub
@@ -237,7 +239,7 @@ Partial Class FaxSender
     Protected Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.txtNumber.Text = ""
         ' Clearing the stored selection as well keeps Page_Load from putting the old address-book
-        ' numbers back into txtNumber on the next request.
+        ' numbers back into txtNumber on the next first load of the page.
         Global_Settings._FaxNumbersOutofAddressbook = String.Empty
     End Sub
 

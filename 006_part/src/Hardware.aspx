@@ -20,8 +20,8 @@
       </asp:TemplateField>
       <asp:TemplateField>
         <ItemTemplate>
-          <asp:Button ID="Button2" runat="server" Text="Info" CommandArgument='<%# Eval("bt1") %>' OnClick="Button2_Click" />
-          <asp:Button ID="Button3" runat="server" Text="Kanäle" CommandArgument='<%# Eval("bt2") %>' OnClick="Button3_Click" />
+          <asp:Button ID="Button2" runat="server" Visible='<%# Convert.ToBoolean(Eval("visible")) %>' Text="Info" CommandArgument='<%# Eval("bt1") %>' OnClick="Button2_Click" />
+          <asp:Button ID="Button3" runat="server" Visible='<%# Convert.ToBoolean(Eval("visible")) %>' Text="Kanäle" CommandArgument='<%# Eval("bt2") %>' OnClick="Button3_Click" />
         </ItemTemplate>
       </asp:TemplateField>
     </Columns>

@@ -7,10 +7,11 @@ Public Class FaxTests
         Directory.CreateDirectory(Jobs)
     End Sub
 
-    Private Shared Function Send(web As Browser, number As String, fileName As String, content As Byte(), Optional address As String = "me@example.com") As String
+    Private Shared Function Send(web As Browser, number As String, fileName As String, content As Byte(), Optional address As String = "me@example.com", Optional attempts As String = "2") As String
         web.Open("Client/FaxSender.aspx")
         Return web.Post(New Dictionary(Of String, String) From {
-            {web.FieldName("txtNumber"), number}, {web.FieldName("txtAddress"), address}, {web.FieldName("btnSend"), "Senden"}},
+            {web.FieldName("txtNumber"), number}, {web.FieldName("txtAddress"), address}, {web.FieldName("txtAmount"), attempts},
+            {web.FieldName("txtTime"), "12/24/2026 08:00:00"}, {web.FieldName("btnSend"), "Senden"}},
             Tuple.Create(web.FieldName("FLFileUpload"), fileName, content))
     End Function
 
@@ -24,9 +25,9 @@ Public Class FaxTests
         ClearQueue()
         Dim document = Text.Encoding.ASCII.GetBytes("%PDF-1.4 fax" & vbLf & Guid.NewGuid().ToString())
         Dim web As New Browser("faxuser", "faxuser")
-        Send(web, "030123456", "Brief.pdf", document)
-        Assert.Equal(New String() {"1|faxuser|me@example.com|030123456|2|Wartend|PDF"}, QueueRows(web))
-        Assert.Matches("^\d{4}-\d\d-\d\d_\d\d:\d\d:\d\d$", web.Rows("GVJobs")(0)(4))
+        Send(web, "030123456", "Brief.pdf", document, attempts:="5")
+        Assert.Equal("1 faxuser me@example.com 030123456 2026-12-24 08:00:00 5 Wartend 1.pdf", File.ReadAllText(Path.Combine(Jobs, "1.Job")).Trim())
+        Assert.Equal(New String() {"1|faxuser|me@example.com|030123456|5|Wartend|PDF"}, QueueRows(web))
 
         Dim button = web.FieldName("GVJobs$ctl02$ImageButton1")
         web.Post(New Dictionary(Of String, String) From {{button & ".x", "1"}, {button & ".y", "1"}})
@@ -48,8 +49,8 @@ Public Class FaxTests
         Dim web As New Browser
         web.Open("Client/FaxSender.aspx")
         Assert.DoesNotContain("lblfaxnr", web.Html)
-        web.Post(New Dictionary(Of String, String) From {{web.FieldName("btnSend"), "Senden"}})
-        For Each label In {"lblfaxnr", "lblmail", "lblFax2send"}
+        web.Post(New Dictionary(Of String, String) From {{web.FieldName("txtTime"), ""}, {web.FieldName("txtAmount"), ""}, {web.FieldName("btnSend"), "Senden"}})
+        For Each label In {"lblfaxnr", "lblmail", "lblTime", "lblwaehlen", "lblFax2send"}
             Assert.Contains("id=""ctl00_ContentPlaceHolder1_" & label & """", web.Html)
         Next
         Assert.DoesNotContain("lblExtension", web.Html)

@@ -10,6 +10,10 @@ Public Class HardwareTests
         Assert.Equal(New String() {"Device 0|2|Active|ISDN controller 1", "Device 1|1|Inactive|Analog modem 1"}, rows.Select(Function(r) String.Join("|", r.Take(4))).ToArray())
         Assert.Matches("src=""images/ball_greenS.gif""[\s\S]*src=""images/ball_glass_redS.gif""", web.Html)
         Assert.Matches("gvDevices_ctl02_CheckBox1[^>]*checked=""checked""", web.Html)
+        For Each button In {"Button2", "Button3"}
+            Assert.Contains("gvDevices$ctl02$" & button, web.Html)
+            Assert.DoesNotContain("gvDevices$ctl03$" & button, web.Html)
+        Next
 
         Dim devices = File.ReadAllText(DeviceFile)
         File.WriteAllText(DeviceFile, "")
@@ -25,9 +29,9 @@ Public Class HardwareTests
     Public Sub DeviceButtons_OpenTheInfoAndChannelViews_AndButton1ClosesTheViews()
         Dim web As New Browser
         web.Open("Hardware.aspx")
-        web.Post(New Dictionary(Of String, String) From {{web.FieldName("gvDevices$ctl03$Button2"), "Info"}})
+        web.Post(New Dictionary(Of String, String) From {{web.FieldName("gvDevices$ctl02$Button2"), "Info"}})
         Assert.Contains("T.30 modem for fax Grop 3 Supported:", web.Rows("gvinfo").Select(Function(r) r(0)))
-        web.Post(New Dictionary(Of String, String) From {{web.FieldName("gvDevices$ctl03$Button3"), "Kanäle"}})
+        web.Post(New Dictionary(Of String, String) From {{web.FieldName("gvDevices$ctl02$Button3"), "Kanäle"}})
         Assert.Equal(New String() {"Sender|Kanal 0", "Receiver|Kanal 1"}, web.Rows("gvKanal").Select(Function(r) String.Join("|", r)).ToArray())
         Assert.DoesNotContain("id=""ctl00_ContentPlaceHolder1_gvinfo""", web.Html)
 
