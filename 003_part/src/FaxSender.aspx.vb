@@ -239,7 +239,7 @@ Partial Class FaxSender
     Protected Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.txtNumber.Text = ""
         ' Clearing the stored selection as well keeps Page_Load from putting the old address-book
-        ' numbers back into txtNumber on the next first load of the page.
+        ' numbers back into txtNumber the next time the page is opened.
         Global_Settings._FaxNumbersOutofAddressbook = String.Empty
     End Sub
 
