@@ -88,6 +88,10 @@ Public Class ActiveDirectory
                 _userList.Rows.Add(_newRow)
 
             Next
+            resultCol.Dispose()
+            searcher.Dispose()
+            root.Dispose()
+            entry.Dispose()
 
             Return _userList
 

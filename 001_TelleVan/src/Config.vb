@@ -25,6 +25,7 @@ Public Class Config
                     Dim rkey As RegistryKey
                     rkey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\LanmetorFaxService")
                     Dim regFolder As String = rkey.GetValue("Imagepath").ToString()
+                    rkey.Close()
 
                     _path = regFolder.Remove(regFolder.LastIndexOf("\"), regFolder.Length - regFolder.LastIndexOf("\")) + "\"
 
@@ -88,7 +89,7 @@ Public Class Config
         If getDatabaseType() = "SQL_SERVER" Then
             Return "server=" + getDatabase() + ";Initial Catalog=" + getDatabaseName() + ";User ID=" + getDatabaseuser() + ";Password=" + getDatabasepass()
         Else
-            Return _DBName
+            Return getDatabaseName()
         End If
 
     End Function

@@ -66,9 +66,8 @@ Public Class Global_Settings
             End If
             If gotpath = False Then
                 myReg = Registry.LocalMachine.OpenSubKey(InstallationRegistryPath, False)
-                ' A missing key or value throws here. The Catch swallows it, so the CommonAppData
-                ' fallback below is not reached.
-                If myReg.GetValue("0099BP").ToString <> String.Empty Then
+                ' A missing key or value goes on to the CommonAppData fallback below.
+                If Not IsNothing(myReg) AndAlso Not IsNothing(myReg.GetValue("0099BP")) AndAlso myReg.GetValue("0099BP").ToString <> String.Empty Then
                     gotpath = False
                     For Each files As String In Directory.GetFiles(myReg.GetValue("0099BP").ToString)
                         If (files.EndsWith(".xml") AndAlso files.EndsWith("VisendoFaxServer.xml")) Then
@@ -230,7 +229,7 @@ Public Class Global_Settings
                 account.Name = VisendoNode.LocalName
                 Dim msnnode As TelleVan.cMsn
                 Dim nodemsn As Xml.XmlNode
-                For Each nodemsn In VisendoNode.SelectNodes("//MSNList/@User")
+                For Each nodemsn In VisendoNode.SelectNodes(".//MSNList/@User")
                     msnnode = New TelleVan.cMsn
                     msnnode.Username = nodemsn.InnerText
                     account.MSN.Add(msnnode)

@@ -18,16 +18,12 @@ Imports System.Security.cryptography
 Public Class SettingsManagerClient
 #Region " Declarations "
     ''' <summary>
-    ''' These four fields are Shared. Every instance in the application domain, across concurrent
-    ''' web requests, reads and writes the same values, and New resets all of them.
+    ''' Each instance keeps its own request, response and last error.
     ''' </summary>
-    Private Shared m_strLastError As String
-    Private Shared errcount As Int16 = 0
-    Private Shared _XMLrequest As XmlDocument
-    Private Shared _XMLresponse As XmlDocument
-    ''' <summary>
-    ''' Reads and writes the Shared field, so a request set on one instance is seen by all of them.
-    ''' </summary>
+    Private m_strLastError As String
+    Private errcount As Int16 = 0
+    Private _XMLrequest As XmlDocument
+    Private _XMLresponse As XmlDocument
     Public Property XMLRequest As XmlDocument
         Get
             Return _XMLrequest
@@ -114,10 +110,6 @@ Public Class SettingsManagerClient
         End Set
     End Property
 #End Region
-    ''' <summary>
-    ''' Building a new client also clears the request, response and last error left by any other
-    ''' instance.
-    ''' </summary>
     Sub New()
 
         errcount = 0
@@ -155,9 +147,9 @@ Public Class SettingsManagerClient
             strRequest.Append("User-Agent: 1.1 " & vbCrLf)
             strRequest.AppendFormat("Host: {0}:{1}" & vbCrLf, ipaddress, port)
             strRequest.Append("Content-Type: text/xml " & vbCrLf)
-            ' Content-length is the character count, and ASCII encoding writes one byte per
-            ' character. The blank line that follows ends the headers.
-            strRequest.AppendFormat("Content-length: {0} " & vbCrLf & vbCrLf, sending.Length)
+            ' Content-length is the byte count of the UTF-8 body. The blank line that follows ends
+            ' the headers.
+            strRequest.AppendFormat("Content-length: {0} " & vbCrLf & vbCrLf, Encoding.UTF8.GetByteCount(sending))
             strRequest.Append(sending)
 
             ' Sends small writes at once rather than batching them.
@@ -166,13 +158,19 @@ Public Class SettingsManagerClient
             netstream = tcpclient.GetStream()
 
             If netstream.CanWrite And netstream.CanRead Then
-                Dim sendbytes As [Byte]() = Encoding.ASCII.GetBytes(strRequest.ToString)
+                Dim sendbytes As [Byte]() = Encoding.UTF8.GetBytes(strRequest.ToString)
                 netstream.Write(sendbytes, 0, sendbytes.Length)
-                ' Just do something with the response 
+                ' Reads the reply until the server closes the connection; it may come in several
+                ' parts.
                 Dim bytes(tcpclient.ReceiveBufferSize) As Byte
-                netstream.Read(bytes, 0, tcpclient.ReceiveBufferSize)
+                Dim received As New MemoryStream
+                Dim count As Integer = netstream.Read(bytes, 0, tcpclient.ReceiveBufferSize)
+                Do While count > 0
+                    received.Write(bytes, 0, count)
+                    count = netstream.Read(bytes, 0, tcpclient.ReceiveBufferSize)
+                Loop
                 Dim strPacket As String
-                strPacket = Encoding.ASCII.GetString(bytes)
+                strPacket = Encoding.UTF8.GetString(received.ToArray())
                 ' Drops the status line and headers in front of the XML declaration and removes
                 ' CRLF pairs. With no declaration, IndexOf gives -1 and Remove throws, which the
                 ' Catch turns into False.
@@ -206,7 +204,7 @@ Public Class SettingsManagerClient
             tcpclient.Close()
             Return myret
         Catch ex As Exception
-            ' Counts failures across all instances, because the field is Shared.
+            ' Counts this instance's failures.
             errcount += CType(1, Int16)
             If netstream IsNot Nothing Then netstream.Close()
             tcpclient.Close()
@@ -223,9 +221,9 @@ Public Class SettingsManagerClient
         Dim ipaddress As String
         Dim port As Integer
         Dim request As HttpWebRequest
-        Dim _Reader As StreamReader
+        Dim _Reader As StreamReader = Nothing
         Dim witer As StreamWriter
-        Dim gotresponse As HttpWebResponse
+        Dim gotresponse As HttpWebResponse = Nothing
         Dim s As String
         Try
             request = Nothing
@@ -241,7 +239,7 @@ Public Class SettingsManagerClient
             request.KeepAlive = False
             ' In milliseconds, so a server that takes more than 2 seconds makes this return False.
             request.Timeout = 2000
-            request.ContentLength = s.Length
+            request.ContentLength = Encoding.UTF8.GetByteCount(s)
 
             witer = New StreamWriter(request.GetRequestStream())
             witer.Write(s)
@@ -260,6 +258,9 @@ Public Class SettingsManagerClient
         Catch ex As Exception
             errcount += CType(1, Int16)
             Console.Write(ex.Message)
+            m_strLastError = ex.ToString()
+            If _Reader IsNot Nothing Then _Reader.Close()
+            If gotresponse IsNot Nothing Then gotresponse.Close()
             Return False
         End Try
     End Function

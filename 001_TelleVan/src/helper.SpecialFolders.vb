@@ -58,31 +58,34 @@ Public Class SpecialFolders
         Get
             ' The buffer is MAX_PATH (260) characters; the API writes a NUL-terminated path into
             ' it, and the text is cut at the first NUL.
-            Dim sPath As String = New String(CType(" ", Char), MAX_PATH), ITidl As ITEMIDLIST
+            Dim sPath As String = New String(CType(" ", Char), MAX_PATH), ITidl As IntPtr
             ' ORs in CSIDL_FLAG_CREATE, so CommonAppData &H23 becomes &H8023 and the shell creates
             ' the folder if it is missing.
             If ForceCreate Then : Folder_ = Folder_ Or CType(CSIDL_FLAG_CREATE, ShellSpecialFolder) : End If
             If (SHGetSpecialFolderLocation(0, CInt(Folder_), ITidl) = S_OK) Then
-                If SHGetPathFromIDList(ITidl.mkid.cb, sPath) Then Return sPath.Substring(0, sPath.IndexOf(CChar(ChrW(0))))
+                ' The shell allocated the item list, so it is freed before the path is returned.
+                Dim Found As Integer = SHGetPathFromIDList(ITidl, sPath)
+                Marshal.FreeCoTaskMem(ITidl)
+                If Found <> 0 Then Return sPath.Substring(0, sPath.IndexOf(CChar(ChrW(0))))
             Else
                 Dim FileLibrary As String = "shfolder.dll"
                 Dim hFileLibHandle As IntPtr = LoadLibrary(FileLibrary)
                 If Not hFileLibHandle.Equals(IntPtr.Zero) Then
                     Dim RetVal As Integer = SHGetFolderPath(IntPtr.Zero, Folder_, IntPtr.Zero, 0, sPath)
+                    FreeLibrary(hFileLibHandle)
                     If RetVal = 0 Then
                         Dim TruncPos As Integer = sPath.IndexOf(CChar(ChrW(0)))
                         If TruncPos > -1 Then Return sPath.Substring(0, TruncPos)
                         Return (sPath)
-                    Else
-                        FreeLibrary(hFileLibHandle) : End If
+                    End If
                 End If
             End If
-            ' If neither call succeeds, the buffer comes back without being cut at a NUL.
-            Return (sPath) : End Get
+            ' If neither call succeeds, there is no folder to give.
+            Return String.Empty : End Get
     End Property
     Private Declare Auto Function SHGetFolderPath Lib "shfolder.dll" Alias "SHGetFolderPath" (ByVal hwndOwner As IntPtr, ByVal nFolder As Integer, ByVal hToken As IntPtr, ByVal dwFlags As Integer, ByVal pszPath As String) As Integer
-    Private Declare Auto Function SHGetSpecialFolderLocation Lib "shell32.dll" Alias "SHGetSpecialFolderLocation" (ByVal hwndOwner As Integer, ByVal nFolder As Integer, ByRef ppidl As ITEMIDLIST) As Integer
-    Private Declare Auto Function SHGetPathFromIDList Lib "shell32.dll" Alias "SHGetPathFromIDList" (ByVal pidList As Integer, ByVal lpBuffer As String) As Integer
+    Private Declare Auto Function SHGetSpecialFolderLocation Lib "shell32.dll" Alias "SHGetSpecialFolderLocation" (ByVal hwndOwner As Integer, ByVal nFolder As Integer, ByRef ppidl As IntPtr) As Integer
+    Private Declare Auto Function SHGetPathFromIDList Lib "shell32.dll" Alias "SHGetPathFromIDList" (ByVal pidList As IntPtr, ByVal lpBuffer As String) As Integer
     Private Declare Auto Function LoadLibrary Lib "kernel32.dll" Alias "LoadLibrary" (ByVal lpLibFileName As String) As IntPtr
     Private Declare Auto Function FreeLibrary Lib "kernel32.dll" Alias "FreeLibrary" (ByVal hLibModule As IntPtr) As Integer
     Private Const S_OK As Integer = 0, MAX_PATH As Integer = 260, CSIDL_FLAG_CREATE As Integer = &H8000

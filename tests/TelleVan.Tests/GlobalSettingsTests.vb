@@ -97,4 +97,29 @@ Public Class GlobalSettingsTests
             Assert.Equal(1L, second.Count)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Extract_UnpacksTheZipIntoItsFolder()
+        Dim folder = Directory.CreateDirectory(Path.Combine(install.Folder, "unpack")).FullName
+        Dim zipPath = Path.Combine(folder, "faxes.zip")
+        Using zip As New ZipOutputStream(File.Create(zipPath))
+            zip.PutNextEntry(New ZipEntry("fax.txt"))
+            Dim content = Text.Encoding.ASCII.GetBytes("a fax")
+            zip.Write(content, 0, content.Length)
+        End Using
+        Dim extractor As New CreateZipFile.MainForm
+        extractor.extract(zipPath)
+        Assert.Equal("a fax", File.ReadAllText(Path.Combine(folder, "fax.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub ZipIt_AfterAFailedRunLeftTheSupportFolder_StillZips()
+        Global_Settings._app_path = install.Folder
+        Dim leftover = Directory.CreateDirectory(install.Folder & "Support").FullName
+        File.WriteAllText(Path.Combine(leftover, "VisendoFaxServer.xml"), "old")
+        Dim zipper As New CreateZipFile.MainForm
+        zipper.ZipIt()
+        Assert.True(File.Exists(Path.Combine(install.Folder, "Support.zip")))
+        Assert.False(Directory.Exists(leftover))
+    End Sub
 End Class

@@ -77,9 +77,12 @@ Public Class SettingsTests
     <Fact>
     Public Sub SenderReceiverAndDeviceData_Load()
         Dim doc = install.Settings()
+        doc.SelectSingleNode("//OutsideCallNr").InnerText = "9"
+        doc.SelectSingleNode("//AppendChar").InnerText = "+"
         Dim sender As New cSenderSettings
         sender.loadData(doc)
         Assert.Equal(49, sender.Countrycode)
+        Assert.Equal(New Object() {9, 123456, "+"}, New Object() {sender.Amtsholung, sender.Sendernumber, sender.ReceiverNumber_Präfix})
         Assert.Equal(CByte(1), sender.Uebermittlungstyp)
         Dim receiver As New cReceiverSettings
         receiver.loadData(doc)
@@ -92,8 +95,18 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub cAccounts_LoadsAnAccount_WithItsMsnEntriesAndRouting()
+        Dim accounts = install.Load("VisendoFaxAccounts.xml")
+        Dim service = accounts.CreateElement("Services")
+        For Each attribute In {"Type=2", "Active=True", "Name=Mail2Fax", "Description=Mail"}
+            service.SetAttribute(attribute.Split("="c)(0), attribute.Split("="c)(1))
+        Next
+        accounts.SelectSingleNode("//Sales").AppendChild(service)
         Dim account As New cAccounts
-        account.loadsettings(install.Load("VisendoFaxAccounts.xml"), "Sales")
+        account.loadsettings(accounts, "Sales")
+        Assert.Equal("Mail2Fax", Assert.Single(account.Services).Name)
+        Dim support As New cAccounts
+        support.loadsettings(accounts, "Support")
+        Assert.Empty(support.Services)
         Assert.Equal("0", account.DeviceIndex)
         Assert.Equal(4711, account.senderNr)
         Dim msn = Assert.Single(account.MSN)
@@ -114,6 +127,7 @@ Public Class SettingsTests
         Global_Settings.Installationpath = install.Folder
         Global_Settings._getAccountsListForTreeView()
         Assert.Equal(New String() {"Sales", "Support"}, Global_Settings.StoredData.Accounts.ConvertAll(Function(a) a.Name).ToArray())
+        Assert.Equal(New String() {"Administrator", "faxuser"}, Global_Settings.StoredData.Accounts.ConvertAll(Function(a) Assert.Single(a.MSN).Username).ToArray())
 
         File.WriteAllText(Path.Combine(install.Folder, "VisendoFaxServerComputers.xml"),
             "<VisendoFax><Computers name=""first"" port=""1001"" /><Computers name=""second"" port=""1002"" /></VisendoFax>")

@@ -16,17 +16,20 @@ Public Class MainForm
         Dim zipfilename As String
         Dim ext As String
         Dim fz As FastZip = New FastZip()
-        Dim fs As FileStream = Stream.Null
-        Dim outStream As FileStream = Stream.Null
+        Dim fs As Stream = Stream.Null
+        Dim outStream As Stream = Stream.Null
         Dim directoryPath As String = String.Empty
 
         zipfilepath = Path.GetDirectoryName(targetfilepath)
         ext = Path.GetExtension(targetfilepath)
         zipfilename = Path.GetFileName(targetfilepath).Replace(ext, "")
         Dim s As ZipInputStream = New ZipInputStream(File.OpenRead(targetfilepath))
+        s.Close()
         fz.ExtractZip(targetfilepath, Path.GetDirectoryName(targetfilepath) & "\", "")
 
-        ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(fs, outStream, False)
+        ' Decompress throws on an empty input, so the streams are only decompressed when they hold
+        ' data.
+        If fs.Length > 0 Then ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(fs, outStream, False)
 
         fs.Close()
         outStream.Flush()
@@ -57,16 +60,15 @@ Public Class MainForm
                 ' The file name with a leading backslash, so "C:\app\a.xml" gives "\a.xml" and can be
                 ' appended to the folder path directly.
                 Dim copy_file As String = "\" & Path.GetFileName(xmlFile)
-                ' File.Copy without overwrite throws if Support still holds a file with the same
-                ' name.
-                System.IO.File.Copy(xmlFile, foldername & copy_file)
+                ' Overwrites a copy that a failed earlier run left in Support.
+                System.IO.File.Copy(xmlFile, foldername & copy_file, True)
             End If
         Next
 
         'Kopiert alle Dateien aus dem 'Logs'-Ordner in den 'Logs'-Ordner, der sich im Ordner '/support' befindet.
         For Each logFile In System.IO.Directory.GetFiles(Global_Settings._app_path & "\Logs")
             Dim copy_file As String = "\" & Path.GetFileName(logFile)
-            System.IO.File.Copy(logFile, foldername & "\Logs" & copy_file)
+            System.IO.File.Copy(logFile, foldername & "\Logs" & copy_file, True)
         Next
 
         Dim filename As String

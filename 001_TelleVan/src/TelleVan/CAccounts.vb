@@ -1033,15 +1033,17 @@ Public Class cAccounts
         DeviceIndex = aIndex
         Dim s As AccountServices
         Dim t As XmlNode
-        ' This query is not limited to the account: every Services element in the document is
-        ' visited. Each must carry Type, Active, Name and Description attributes. A missing
-        ' attribute, or text that cannot convert to Byte or Boolean, throws and ends the load.
-        For Each t In xmldoc.SelectNodes("//Services")
+        ' Each Services element of the account becomes one entry of Services. Each must carry
+        ' Type, Active, Name and Description attributes. A missing attribute, or text that cannot
+        ' convert to Byte or Boolean, throws and ends the load.
+        Services = New AccountServicesCollection
+        For Each t In xmldoc.SelectNodes("//" & Accname & "//Services")
             s = New AccountServices
             s.Type = t.Attributes("Type").InnerText
             s.Active = t.Attributes("Active").InnerText
             s.Name = t.Attributes("Name").InnerText
             s.Description = t.Attributes("Description").InnerText
+            Services.Add(s)
         Next
         ' DeviceIndex ends up holding the raw element text, whether or not it is numeric.
         DeviceIndex = xmldoc.SelectSingleNode("//" & Accname & "//" & "DeviceIndex").InnerText
@@ -1078,7 +1080,7 @@ Public Class cAccounts
 
 
     ''' <summary>
-    ''' Services is Nothing until a caller assigns it, because loadsettings does not set it.
+    ''' Services is Nothing until loadsettings finds the account or a caller assigns it.
     ''' </summary>
     Public Property Services() As AccountServicesCollection
         Get

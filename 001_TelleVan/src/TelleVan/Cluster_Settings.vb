@@ -112,7 +112,7 @@ End Class
 ''' </summary>
 Public Class cMail2Fax
     Private _Servername As String
-    Private _Port As Byte
+    Private _Port As Integer
     Private _activatePolling As Boolean
     Private _Benutzer As String
     Private _Passwort As String
@@ -133,11 +133,11 @@ Public Class cMail2Fax
             _Servername = Value
         End Set
     End Property
-    Public Property Port() As Byte
+    Public Property Port() As Integer
         Get
             Return _Port
         End Get
-        Set(ByVal Value As Byte)
+        Set(ByVal Value As Integer)
             _Port = Value
         End Set
     End Property
@@ -222,12 +222,12 @@ Public Class cSenderSettings
     Private _sendNotification As Boolean
     Public Sub loadData(ByVal xmldoc As XmlDocument)
         Me.Countrycode = CShort(xmldoc.SelectSingleNode("//CountyCode").InnerText)
-        Me.Amtsholung = CInt(xmldoc.SelectSingleNode("//UseSenderAuthentification").InnerText)
-        Me.Sendernumber = CInt(xmldoc.SelectSingleNode("//OutsideCallNr").InnerText)
+        Me.Amtsholung = CInt(xmldoc.SelectSingleNode("//OutsideCallNr").InnerText)
+        Me.Sendernumber = CInt(xmldoc.SelectSingleNode("//MSN").InnerText)
         Me.AppendtoSendernumber = CBool(xmldoc.SelectSingleNode("//Compose").InnerText)
         Me.Sendernumber_Präfix = CInt(xmldoc.SelectSingleNode("//ComposeNumber").InnerText)
         Me.AppendtoReceiverNumber = CBool(xmldoc.SelectSingleNode("//Append").InnerText)
-        Me.ReceiverNumber_Präfix = CStr(CInt(CBool(xmldoc.SelectSingleNode("//AppendChar").InnerText)))
+        Me.ReceiverNumber_Präfix = xmldoc.SelectSingleNode("//AppendChar").InnerText
         Me.Uebermittlungstyp = CByte(xmldoc.SelectSingleNode("//FaxType").InnerText)
 
     End Sub
