@@ -32,6 +32,15 @@ Partial Public Class EmpfangeneFaxe
     Protected WithEvents GridView1 As Global.System.Web.UI.WebControls.GridView
     
     '''<summary>
+    '''lblerror-Steuerelement.
+    '''</summary>
+    '''<remarks>
+    '''Automatisch generiertes Feld.
+    '''Zum Ändern Feld in die Designerdatei von der Code-Behind-Datei verschieben.
+    '''</remarks>
+    Protected WithEvents lblerror As Global.System.Web.UI.WebControls.Label
+    
+    '''<summary>
     '''UpdatePanel1-Steuerelement.
     '''</summary>
     '''<remarks>

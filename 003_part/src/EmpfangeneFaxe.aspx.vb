@@ -70,7 +70,8 @@ Partial Public Class EmpfangeneFaxe
                         Me.GVSendFaxes.DataBind()
 
                     Catch exp As System.Exception
-
+                        lblerror.Text = exp.Message
+                        lblerror.Visible = True
                     End Try
 
                 Case "SQL_SERVER"
@@ -106,6 +107,8 @@ Partial Public Class EmpfangeneFaxe
                         Me.GVSendFaxes.DataBind()
 
                     Catch exp As System.Exception
+                        lblerror.Text = exp.Message
+                        lblerror.Visible = True
                     Finally
                         If Not (IsNothing(cn)) Then
                             cn.Close()

@@ -164,7 +164,7 @@ Partial Class FaxSender
                         ' threw.
                         Try
                             ' VERBINDUNG INITIALISIEREN
-                            fax.InitConnection(x(UBound(x)), User.Identity.Name, txtTime.Text)
+                            fax.InitConnection(x(UBound(x)), Sender, txtTime.Text)
 
                             ' DATEI ÜBERGEBEN
                             fax.SendFile(FLFileUpload.FileBytes)
@@ -197,7 +197,7 @@ Partial Class FaxSender
 
             ElseIf IsNumeric(FaxNumber) Then
                 ' This branch is reached only when there is no ";". A single entry that fails
-                ' IsNumeric sends nothing.
+                ' IsNumeric sends nothing and shows lblfaxnr.
                 Dim fax1 As CFaxServer
                 fax1 = New CFaxServer
                 Try
@@ -223,7 +223,8 @@ Partial Class FaxSender
                     fax1 = Nothing
                 End Try
 
-
+            Else
+                lblfaxnr.Visible = True
             End If
 
 

@@ -41,6 +41,15 @@ Partial Public Class GesendeteFaxe
     Protected WithEvents GridView1 As Global.System.Web.UI.WebControls.GridView
 
     '''<summary>
+    '''lblerror Steuerelement.
+    '''</summary>
+    '''<remarks>
+    '''Automatisch generiertes Feld.
+    '''Zum Modifizieren verschieben Sie die Felddeklaration von der Designerdatei in die Code-Behind-Datei.
+    '''</remarks>
+    Protected WithEvents lblerror As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
     '''UpdatePanel1 Steuerelement.
     '''</summary>
     '''<remarks>

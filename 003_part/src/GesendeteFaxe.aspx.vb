@@ -90,7 +90,8 @@ Partial Class GesendeteFaxe
                         GVSendFaxes.DataSource = Access_SentFaxes
                         GVSendFaxes.DataBind()
                     Catch ex As Exception
-
+                        lblerror.Text = ex.Message
+                        lblerror.Visible = True
                     End Try
 
                 Case "SQL_SERVER"
@@ -139,7 +140,8 @@ Partial Class GesendeteFaxe
                         GVSendFaxes.DataSource = ds
                         GVSendFaxes.DataBind()
                     Catch ex As Exception
-
+                        lblerror.Text = ex.Message
+                        lblerror.Visible = True
                     Finally
                         ' Finally also runs when Exit Sub leaves the Try early. In that case the
                         ' connection was never opened, and closing an unopened connection is

@@ -43,11 +43,13 @@ Public Class FaxLogTests
             Assert.Equal(200, web.Status)
             Assert.Empty(web.Rows("GVSendFaxes"))
             Assert.Single(Placeholder(web))
+            Assert.Matches("id=""ctl00_ContentPlaceHolder1_lblerror""[^>]*>[^<]+<", web.Html)
 
             File.WriteAllText(Settings, original.Replace(">SQL_SERVER<", ">ACCESDB<"))
             web.Open("Client/GesendeteFaxe.aspx")
             Assert.Equal(200, web.Status)
             Assert.Single(Placeholder(web))
+            Assert.Contains(">OleDb is not implemented.<", web.Html)
 
             File.Delete(Settings)
             web.Open("Client/EmpfangeneFaxe.aspx")

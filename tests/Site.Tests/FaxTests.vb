@@ -56,6 +56,8 @@ Public Class FaxTests
         Assert.DoesNotContain("lblExtension", web.Html)
         Send(web, "030123456", "virus.exe", {77, 90})
         Assert.Contains("id=""ctl00_ContentPlaceHolder1_lblExtension""", web.Html)
+        Send(web, "030 123456", "fax.txt", {65})
+        Assert.Contains("id=""ctl00_ContentPlaceHolder1_lblfaxnr""", web.Html)
         Assert.Empty(Directory.GetFiles(Jobs))
     End Sub
 
