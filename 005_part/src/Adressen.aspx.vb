@@ -213,8 +213,8 @@ Partial Public Class Adressen
                     xmldoc.Load(xmlfile)
                     If IsNothing(xmldoc) Then Exit Sub
                     sysglobal.loadsettings(xmldoc)
-                    If Not System.IO.File.Exists(sysglobal.AddressbookListPath) Then Exit Sub
-                    xmldoc.Load(sysglobal.AddressbookListPath)
+                    If Not System.IO.File.Exists(sysglobal.AddressbookListPath & "\LanmetorFaxAddressbook.xml") Then Exit Sub
+                    xmldoc.Load(sysglobal.AddressbookListPath & "\LanmetorFaxAddressbook.xml")
                     Dim adrId As Integer
                     If Integer.TryParse(Request.QueryString("AdrId"), adrId) Then
                         ' Only a parsed integer goes into the XPath expression, so the query
@@ -308,7 +308,8 @@ Partial Public Class Adressen
         If IsNothing(xmldoc) Then Exit Sub
         sysglobal.loadsettings(xmldoc)
         ' A new document ensures the saved file holds only the AddressBook root, not the settings
-        ' just loaded.
+        ' just loaded. The grid's cells are HTML-encoded and show an empty value as "&nbsp;", so
+        ' each is decoded back to the text it shows.
         xmldoc = New XmlDocument
 
         Dim xmlRoot As XmlNode = xmldoc.CreateNode(XmlNodeType.Element, "", "AddressBook", "")
@@ -319,19 +320,19 @@ Partial Public Class Adressen
             If Not Checkbox1.Checked Then
                 Dim xmlAddress As XmlNode = xmldoc.CreateNode(XmlNodeType.Element, "", "Address", "")
                 Dim xmlAtt As XmlAttribute = DirectCast(xmldoc.CreateNode(XmlNodeType.Attribute, "", "ID", ""), XmlAttribute)
-                xmlAtt.Value = row.Cells(1).Text
+                xmlAtt.Value = Server.HtmlDecode(row.Cells(1).Text.Replace("&nbsp;", ""))
                 xmlAtt = xmlAddress.Attributes.Append(xmlAtt)
                 xmlAtt = DirectCast(xmldoc.CreateNode(XmlNodeType.Attribute, "", "Name", ""), XmlAttribute)
-                xmlAtt.Value = row.Cells(2).Text
+                xmlAtt.Value = Server.HtmlDecode(row.Cells(2).Text.Replace("&nbsp;", ""))
                 xmlAtt = xmlAddress.Attributes.Append(xmlAtt)
                 xmlAtt = DirectCast(xmldoc.CreateNode(XmlNodeType.Attribute, "", "Email", ""), XmlAttribute)
-                xmlAtt.Value = row.Cells(3).Text
+                xmlAtt.Value = Server.HtmlDecode(row.Cells(3).Text.Replace("&nbsp;", ""))
                 xmlAtt = xmlAddress.Attributes.Append(xmlAtt)
                 xmlAtt = DirectCast(xmldoc.CreateNode(XmlNodeType.Attribute, "", "FaxNr", ""), XmlAttribute)
-                xmlAtt.Value = row.Cells(4).Text
+                xmlAtt.Value = Server.HtmlDecode(row.Cells(4).Text.Replace("&nbsp;", ""))
                 xmlAtt = xmlAddress.Attributes.Append(xmlAtt)
                 xmlAtt = DirectCast(xmldoc.CreateNode(XmlNodeType.Attribute, "", "Company", ""), XmlAttribute)
-                xmlAtt.Value = row.Cells(5).Text
+                xmlAtt.Value = Server.HtmlDecode(row.Cells(5).Text.Replace("&nbsp;", ""))
                 xmlAtt = xmlAddress.Attributes.Append(xmlAtt)
                 xmlRoot.AppendChild(xmlAddress)
             End If

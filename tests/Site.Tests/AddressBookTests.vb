@@ -48,10 +48,10 @@ Public Class AddressBookTests
 
     <Fact>
     Public Sub Delete_RemovesTheCheckedRows_AndKeepsTheOthers()
-        File.WriteAllText(Book, "<AddressBook><Address ID=""1"" Name=""A"" Email=""a@x.de"" FaxNr=""1"" Company=""C"" /><Address ID=""2"" Name=""B"" Email=""b@x.de"" FaxNr=""2"" Company=""D"" /><Address ID=""3"" Name=""E"" Email=""e@x.de"" FaxNr=""3"" Company=""F"" /></AddressBook>")
+        File.WriteAllText(Book, "<AddressBook><Address ID=""1"" Name=""A"" Email=""a@x.de"" FaxNr=""1"" Company=""C"" /><Address ID=""2"" Name=""B"" Email=""b@x.de"" FaxNr=""2"" Company=""D"" /><Address ID=""3"" Name=""Müller &amp; Söhne"" Email=""e@x.de"" FaxNr=""3"" Company="""" /></AddressBook>")
         web.Open("Collaboration/Adressbuch.aspx")
         web.Post(New Dictionary(Of String, String) From {{web.FieldName("GVAdresses$ctl03$CheckBox1"), "on"}, {web.FieldName("Button10"), "Löschen"}})
-        Assert.Equal(New String() {"1|A|a@x.de|1|C", "3|E|e@x.de|3|F"}, InFile())
+        Assert.Equal(New String() {"1|A|a@x.de|1|C", "3|Müller & Söhne|e@x.de|3|"}, InFile())
         Assert.Equal(InFile(), Listed())
     End Sub
 
