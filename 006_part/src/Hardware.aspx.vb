@@ -3,10 +3,10 @@ Imports BrireNia
 Partial Class Hardware
     Inherits System.Web.UI.Page
     ''' <summary>
-    ''' Shared, so one collection serves all users. Each first load of the page by anyone clears and
-    ''' refills it, and postbacks read whatever the last first load left.
+    ''' Each first load fills it and keeps it in the user's session, and postbacks read what that
+    ''' user's first load left.
     ''' </summary>
-    Private Shared CurrentDeviceCollection As DeviceinfoCollection = New DeviceinfoCollection
+    Private CurrentDeviceCollection As DeviceinfoCollection = New DeviceinfoCollection
 
 
     Private Sub LoadSettings()
@@ -42,6 +42,7 @@ Partial Class Hardware
                 CurrentDeviceCollection.Add(device)
 
             Next
+            Session("CurrentDeviceCollection") = CurrentDeviceCollection
 
 
             Dim m1 As New Menu
@@ -62,7 +63,8 @@ Partial Class Hardware
 
             Call CreateDeviceList()
 
-
+        Else
+            CurrentDeviceCollection = If(Session("CurrentDeviceCollection"), CurrentDeviceCollection)
         End If
 
     End Sub
@@ -154,9 +156,10 @@ Partial Class Hardware
 
                 gvAnalogAktiv.DataSource = ds4
                 gvAnalogAktiv.DataBind()
-                ' The analog list starts disabled after each rebind. CheckBox2_CheckedChanged
-                ' swaps which of the two lists can be edited.
+                ' The analog list starts disabled and the ISDN list enabled after each rebind.
+                ' CheckBox2_CheckedChanged swaps which of the two lists can be edited.
                 gvAnalogAktiv.Enabled = False
+                GVISDNAktiv.Enabled = True
 
                 gvDevices.Visible = True
 

@@ -172,6 +172,7 @@ Partial Public Class Server
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+        _CurrentService.Dispose()
         _CurrentService = New ServiceController("Visendo Fax Service")
 
         If Not Page.IsPostBack Then
@@ -315,8 +316,9 @@ Partial Public Class Server
             If Zeile.FindControl("Button1").UniqueID = Startbutton.UniqueID Then
 
                 _CurrentService.MachineName = Zeile.Cells(1).Text
+                _CurrentService.Dispose()
                 If Not IsNumeric(Left(Zeile.Cells(1).Text, 1)) Then
-                    _CurrentService = New ServiceController("Visendo Fax Service")
+                    _CurrentService = New ServiceController("Visendo Fax Service", Zeile.Cells(1).Text)
                 Else
                     _CurrentService = New ServiceController("Visendo Fax Service", Zeile.Cells(1).Text)
                 End If

@@ -5,12 +5,12 @@ Partial Class Warteschlange
     Inherits System.Web.UI.Page
 
     ''' <summary>
-    ''' Shared fields exist once per application, so every request and user works on the same
-    ''' DataSet and tables; FuelleGV replaces the job table on each call.
+    ''' Each request works on its own DataSet and tables; FuelleGV replaces the job table on each
+    ''' call.
     ''' </summary>
-    Private Shared ds As New DataSet
-    Private Shared table As New DataTable
-    Private Shared headertable As New DataTable
+    Private ds As New DataSet
+    Private table As New DataTable
+    Private headertable As New DataTable
 
     Protected Sub GVAdresses_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Return

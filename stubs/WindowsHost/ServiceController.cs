@@ -6,7 +6,7 @@ using System;
 using System.ServiceProcess;
 using Microsoft.Win32;
 
-public class ServiceController
+public class ServiceController : IDisposable
 {
 	private const string Services = @"SYSTEM\CurrentControlSet\Services";
 	private readonly string serviceName;
@@ -28,6 +28,10 @@ public class ServiceController
 	public ServiceControllerStatus Status
 	{
 		get { return status; }
+	}
+
+	public void Dispose()
+	{
 	}
 
 	public void Refresh()

@@ -12,6 +12,7 @@ Public Class Browser
     Public Shared ReadOnly RunDir As String = Environment.GetEnvironmentVariable("RUN_DIR")
     Public Shared ReadOnly Install As String = Path.Combine(RunDir, "install")
     Private ReadOnly authorization As String
+    Private ReadOnly cookies As New CookieContainer
     Public Url As String
     Public Html As String
     Public Body As Byte()
@@ -104,6 +105,7 @@ Public Class Browser
             Dim request = DirectCast(WebRequest.Create(address), HttpWebRequest)
             request.AllowAutoRedirect = False
             request.Headers("Authorization") = authorization
+            request.CookieContainer = cookies
             If form IsNot Nothing Then
                 request.Method = "POST"
                 Dim data As Byte()

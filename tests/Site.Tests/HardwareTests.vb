@@ -45,6 +45,14 @@ Public Class HardwareTests
     Public Sub ActiveDeviceView_ListsIsdnAndAnalogApart_AndCbAnalogSwitchesWhichIsEnabled()
         Dim web As New Browser
         web.Open("Hardware.aspx")
+        ' Another user's first load, while the machine has no devices, leaves this user's lists alone.
+        Dim devices = File.ReadAllText(DeviceFile)
+        File.WriteAllText(DeviceFile, "")
+        Try
+            Call New Browser("faxuser", "faxuser").Open("Hardware.aspx")
+        Finally
+            File.WriteAllText(DeviceFile, devices)
+        End Try
         web.PostBack(web.FieldName("Menu1"), "2")
         Assert.Equal(New String() {"True|ISDN controller 1"}, web.Rows("GVISDNAktiv").Select(Function(r) String.Join("|", r)).ToArray())
         Assert.Equal(New String() {"False|Analog modem 1"}, web.Rows("gvAnalogAktiv").Select(Function(r) String.Join("|", r)).ToArray())
