@@ -12,6 +12,7 @@
   <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" ControlToValidate="txtMessagetext" ErrorMessage="Beschreibung fehlt" /><br />
   <asp:Button ID="Button1" runat="server" Text="Senden" OnClick="Button1_Click" />
   <asp:Label ID="Label2" runat="server" Visible="false" Text="Der Fehlerbericht wurde gesendet." />
+  <asp:Label ID="lblerror" runat="server" Visible="false" EnableViewState="false" ForeColor="Red" />
 </ContentTemplate></asp:UpdatePanel>
 <asp:SiteMapDataSource ID="SiteMapDataSource1" runat="server" StartingNodeUrl="~/Support/Support.aspx" ShowStartingNode="false" />
 </asp:Content>

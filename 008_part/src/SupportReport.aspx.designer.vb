@@ -136,6 +136,15 @@ Partial Public Class SupportReport
     Protected WithEvents Label2 As Global.System.Web.UI.WebControls.Label
 
     '''<summary>
+    '''lblerror-Steuerelement.
+    '''</summary>
+    '''<remarks>
+    '''Automatisch generiertes Feld.
+    '''Zum Ändern das Feld aus der Designerdatei in die Code-Behind-Datei verschieben.
+    '''</remarks>
+    Protected WithEvents lblerror As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
     '''UpdatePanel1-Steuerelement.
     '''</summary>
     '''<remarks>

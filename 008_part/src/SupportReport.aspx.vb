@@ -5,8 +5,8 @@ Partial Class SupportReport
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If (Not Page.IsPostBack) Then
-            ' A type's GUID is fixed for the class, so every report carries the same SupportID.
-            Dim t1$ = GetType(SupportReport).GUID.ToString
+            ' A new GUID each time, so every report carries its own SupportID.
+            Dim t1$ = Guid.NewGuid().ToString
             Me.txtSupportID.Text = t1
         End If
     End Sub
@@ -68,8 +68,8 @@ Partial Class SupportReport
 
             Dim f As New CreateZipFile.MainForm
 
-            ' Any failure while zipping, attaching or sending is caught and dropped, so Label2 is
-            ' shown only after Send returns without error.
+            ' Any failure while zipping, attaching or sending shows its message in lblerror, so
+            ' Label2 is shown only after Send returns without error.
             Try
                 f.ZipIt()
 
@@ -79,9 +79,14 @@ Partial Class SupportReport
                 Me.Label2.Visible = True
 
             Catch ex As Exception
+                Me.lblerror.Text = ex.Message
+                Me.lblerror.Visible = True
             End Try
-            ' Closes the attachment, so the next report can write Support.zip again.
+            ' Closes the attachment, so the next report can write Support.zip again, and then the
+            ' message and the mail client.
             mm.Attachments.Dispose()
+            mm.Dispose()
+            smtp.Dispose()
         End If
     End Sub
 

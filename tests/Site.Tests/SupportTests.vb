@@ -41,7 +41,7 @@ Public Class SupportTests
     End Sub
 
     <Fact>
-    Public Sub Report_WithTheMailServerDown_SendsNothing_AndLabel2StaysHidden()
+    Public Sub Report_WithTheMailServerDown_SendsNothing_AndLblerrorSaysWhy()
         Dim original = File.ReadAllText(Settings)
         Dim before = Directory.GetFiles(Mail).Length
         File.WriteAllText(Settings, original.Replace("<SMTPPort>" & Environment.GetEnvironmentVariable("SMTP_PORT"), "<SMTPPort>1"))
@@ -50,6 +50,7 @@ Public Class SupportTests
             Report(web)
             Assert.Equal(200, web.Status)
             Assert.DoesNotContain("Label2", web.Html)
+            Assert.Matches("id=""ctl00_ContentPlaceHolder1_lblerror""[^>]*>[^<]+<", web.Html)
             Assert.Equal(before, Directory.GetFiles(Mail).Length)
         Finally
             File.WriteAllText(Settings, original)
