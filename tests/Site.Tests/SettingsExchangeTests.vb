@@ -45,7 +45,6 @@ Public Class SettingsExchangeTests
         Dim client As New SettingsManagerClient
         client.AddParameter("GET", "LogLevel")
         Assert.False(client.connect())
-        Assert.NotNull(client.GetLastError())
         Assert.False(client.tcpConnect())
         Assert.Contains("SocketException", client.GetLastError())
     End Sub

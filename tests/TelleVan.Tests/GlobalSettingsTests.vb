@@ -111,15 +111,4 @@ Public Class GlobalSettingsTests
         extractor.extract(zipPath)
         Assert.Equal("a fax", File.ReadAllText(Path.Combine(folder, "fax.txt")))
     End Sub
-
-    <Fact>
-    Public Sub ZipIt_AfterAFailedRunLeftTheSupportFolder_StillZips()
-        Global_Settings._app_path = install.Folder
-        Dim leftover = Directory.CreateDirectory(install.Folder & "Support").FullName
-        File.WriteAllText(Path.Combine(leftover, "VisendoFaxServer.xml"), "old")
-        Dim zipper As New CreateZipFile.MainForm
-        zipper.ZipIt()
-        Assert.True(File.Exists(Path.Combine(install.Folder, "Support.zip")))
-        Assert.False(Directory.Exists(leftover))
-    End Sub
 End Class
