@@ -146,7 +146,8 @@ Partial Class FaxSender
             Dim EmpfaengerNummerArray() As String
 
             ' Numbers are separated by ";", so "0301234;0305678" sends the fax twice. Entries that
-            ' fail IsNumeric are skipped, such as an empty one after a trailing ";".
+            ' fail IsNumeric are skipped, such as an empty one after a trailing ";"; one that is not
+            ' empty also shows lblfaxnr.
             If FaxNumber.Contains(";") Then
 
                 EmpfaengerNummerArray = FaxNumber.Split(";")
@@ -188,6 +189,8 @@ Partial Class FaxSender
                             fax = Nothing
                         End Try
 
+                    ElseIf FaxNumber <> String.Empty Then
+                        lblfaxnr.Visible = True
                     End If
                 Next
 

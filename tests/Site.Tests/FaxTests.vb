@@ -40,6 +40,7 @@ Public Class FaxTests
         ClearQueue()
         Dim web As New Browser
         Send(web, "030111;abc;040222;", "seite.tif", {1, 2, 3})
+        Assert.Contains("id=""ctl00_ContentPlaceHolder1_lblfaxnr""", web.Html)
         Assert.Equal(New String() {"1|Administrator|me@example.com|030111|2|Wartend|TIF", "2|Administrator|me@example.com|040222|2|Wartend|TIF"}, QueueRows(web))
     End Sub
 
