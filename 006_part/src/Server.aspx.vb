@@ -317,11 +317,7 @@ Partial Public Class Server
 
                 _CurrentService.MachineName = Zeile.Cells(1).Text
                 _CurrentService.Dispose()
-                If Not IsNumeric(Left(Zeile.Cells(1).Text, 1)) Then
-                    _CurrentService = New ServiceController("Visendo Fax Service", Zeile.Cells(1).Text)
-                Else
-                    _CurrentService = New ServiceController("Visendo Fax Service", Zeile.Cells(1).Text)
-                End If
+                _CurrentService = New ServiceController("Visendo Fax Service", Zeile.Cells(1).Text)
 
                 Try
 
