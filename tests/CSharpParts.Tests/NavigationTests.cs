@@ -1,6 +1,6 @@
 using Xunit;
 
-// The navigation strings through their typed access (002_Resources).
+// The navigation strings through their typed access (Resources/).
 public class NavigationTests
 {
 	[Fact]
