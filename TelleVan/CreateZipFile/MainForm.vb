@@ -18,7 +18,6 @@ Public Class MainForm
         Dim fz As FastZip = New FastZip()
         Dim fs As Stream = Stream.Null
         Dim outStream As Stream = Stream.Null
-        Dim directoryPath As String = String.Empty
 
         zipfilepath = Path.GetDirectoryName(targetfilepath)
         ext = Path.GetExtension(targetfilepath)
@@ -76,42 +75,42 @@ Public Class MainForm
 
         filename = foldername
         target = Global_Settings._app_path & "/Support.zip"
-        Dim myz As ICSharpCode.SharpZipLib.Zip.ZipOutputStream
+        Dim zipStream As ICSharpCode.SharpZipLib.Zip.ZipOutputStream
         Dim targets() As String
-        Dim filelogsafter() As String
+        Dim logTargets() As String
         ' GetFiles does not recurse, so the Logs subfolder is listed on its own.
         targets = System.IO.Directory.GetFiles(filename)
-        filelogsafter = System.IO.Directory.GetFiles(filename & "/Logs")
-        myz = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(System.IO.File.Create(target))
-        myz.SetLevel(9)   '  0 - store only to 9 - means best compression 
+        logTargets = System.IO.Directory.GetFiles(filename & "/Logs")
+        zipStream = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(System.IO.File.Create(target))
+        zipStream.SetLevel(9)   '  0 - store only to 9 - means best compression 
         Dim file1 As String
         For Each file1 In targets
-            Dim myz_file As System.IO.FileStream = System.IO.File.OpenRead(file1)
+            Dim sourceFile As System.IO.FileStream = System.IO.File.OpenRead(file1)
             ' The buffer holds the whole file, so a file of 0 bytes gives an empty array.
-            Dim buf(myz_file.Length - 1) As Byte
-            myz_file.Read(buf, 0, buf.Length)
+            Dim buf(sourceFile.Length - 1) As Byte
+            sourceFile.Read(buf, 0, buf.Length)
             ' The entry name is the full source path, not a name relative to the folder.
-            Dim myz_entry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(file1)
-            myz_entry.DateTime = DateTime.Now
-            myz_entry.Size = myz_file.Length
-            myz_file.Close()
-            myz.PutNextEntry(myz_entry)
-            myz.Write(buf, 0, buf.Length)
+            Dim zipEntry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(file1)
+            zipEntry.DateTime = DateTime.Now
+            zipEntry.Size = sourceFile.Length
+            sourceFile.Close()
+            zipStream.PutNextEntry(zipEntry)
+            zipStream.Write(buf, 0, buf.Length)
         Next
-        For Each file1 In filelogsafter
-            Dim myz_file As System.IO.FileStream = System.IO.File.OpenRead(file1)
-            Dim buf(myz_file.Length - 1) As Byte
-            myz_file.Read(buf, 0, buf.Length)
-            Dim myz_entry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(file1)
-            myz_entry.DateTime = DateTime.Now
-            myz_entry.Size = myz_file.Length
-            myz_file.Close()
-            myz.PutNextEntry(myz_entry)
-            myz.Write(buf, 0, buf.Length)
+        For Each file1 In logTargets
+            Dim sourceFile As System.IO.FileStream = System.IO.File.OpenRead(file1)
+            Dim buf(sourceFile.Length - 1) As Byte
+            sourceFile.Read(buf, 0, buf.Length)
+            Dim zipEntry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(file1)
+            zipEntry.DateTime = DateTime.Now
+            zipEntry.Size = sourceFile.Length
+            sourceFile.Close()
+            zipStream.PutNextEntry(zipEntry)
+            zipStream.Write(buf, 0, buf.Length)
         Next
 
-        myz.Finish()
-        myz.Close()
+        zipStream.Finish()
+        zipStream.Close()
 
         ' The copies are deleted only after the zip has been finished and closed.
         Directory.Delete(foldername, True)
@@ -131,7 +130,7 @@ Public Class MainForm
         sLogFolder = Global_Settings._app_path & "\Logs"
 
         Dim sArchiveFile As String
-        sArchiveFile = sArchiveFolder & "LanmetorFaxServer_Logs_" & Now.Date.ToShortDateString.ToString
+        sArchiveFile = sArchiveFolder & "LanmetorFaxServer_Logs_" & Now.Date.ToShortDateString
 
         ' Dots and slashes are replaced so the short date works as a file name: dd.MM.yyyy becomes
         ' dd_MM_yyyy.
@@ -153,39 +152,39 @@ Public Class MainForm
 
         filelog = System.IO.Directory.GetFiles(sLogFolder)
 
-        Dim myz As ICSharpCode.SharpZipLib.Zip.ZipOutputStream
+        Dim zipStream As ICSharpCode.SharpZipLib.Zip.ZipOutputStream
 
-        myz = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(System.IO.File.Create(sArchiveFile))
-        myz.SetLevel(9)
+        zipStream = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(System.IO.File.Create(sArchiveFile))
+        zipStream.SetLevel(9)
 
         Dim target As String
 
-        Dim myz_file As System.IO.FileStream
+        Dim sourceFile As System.IO.FileStream
         Dim buf() As Byte
-        Dim myz_entry As ICSharpCode.SharpZipLib.Zip.ZipEntry
+        Dim zipEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry
 
         For Each target In filelog
             ' EndsWith is case-sensitive, so a file ending in ".LOG" is neither archived nor
             ' deleted.
             If target.EndsWith(".log") Then
-                myz_file = System.IO.File.OpenRead(target)
-                ReDim buf(myz_file.Length - 1)
-                myz_file.Read(buf, 0, buf.Length)
-                myz_entry = New ICSharpCode.SharpZipLib.Zip.ZipEntry(target)
-                myz_entry.DateTime = DateTime.Now
-                myz_entry.Size = myz_file.Length
-                myz_file.Close()
-                myz.PutNextEntry(myz_entry)
+                sourceFile = System.IO.File.OpenRead(target)
+                ReDim buf(sourceFile.Length - 1)
+                sourceFile.Read(buf, 0, buf.Length)
+                zipEntry = New ICSharpCode.SharpZipLib.Zip.ZipEntry(target)
+                zipEntry.DateTime = DateTime.Now
+                zipEntry.Size = sourceFile.Length
+                sourceFile.Close()
+                zipStream.PutNextEntry(zipEntry)
                 ' Each log is deleted only after its bytes have been written to the zip stream.
-                myz.Write(buf, 0, buf.Length)
+                zipStream.Write(buf, 0, buf.Length)
 
                 'Löschen der Logs
                 System.IO.File.Delete(target)
             End If
         Next
 
-        myz.Finish()
-        myz.Close()
+        zipStream.Finish()
+        zipStream.Close()
     End Sub
 
 End Class
