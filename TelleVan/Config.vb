@@ -172,9 +172,8 @@ Public Class Config
 
         Dim strSQL As String = "SELECT * FROM SendFaxes WHERE USERID='" & m_strUserID & "'"
 
-        Dim temp As String = getConnectionString().ToString
         Dim SQL As New DataAccess
-        SQL.ConnectionString = getConnectionString.ToString
+        SQL.ConnectionString = getConnectionString()
         SQL.ConnectDatabase()
 
         Dim strResult As String

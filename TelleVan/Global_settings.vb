@@ -88,7 +88,6 @@ Public Class Global_Settings
         Return _app_path
     End Function
     Public Shared Function GetSpecialFolder() As String
-        Dim SPF As New SpecialFolders
         Dim appfolder As String = String.Empty
         appfolder = SpecialFolders.Folder(SpecialFolders.ShellSpecialFolder.CommonAppData, False) & "\daldarex"
         Return appfolder

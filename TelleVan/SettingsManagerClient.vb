@@ -140,7 +140,7 @@ Public Class SettingsManagerClient
             Dim myret As Boolean = False
 
             ' A Nothing XMLRequest throws here, and the Catch turns that into False.
-            sending = XMLRequest.InnerXml.ToString
+            sending = XMLRequest.InnerXml
 
             strRequest = New StringBuilder
             strRequest.Append("POST / HTTP/1.1" & vbCrLf)
@@ -177,7 +177,7 @@ Public Class SettingsManagerClient
                 If (strPacket.StartsWith("<?xml") = False) Then
                     Dim mypos As Int16
                     mypos = strPacket.IndexOf("<?xml")
-                    strPacket = strPacket.Remove(0, CType(mypos, Integer))
+                    strPacket = strPacket.Remove(0, mypos)
                     strPacket = strPacket.Replace("" & vbCrLf, "")
                 End If
                 ' Parsed as (strPacket = Nothing) = False. VB treats Nothing as "", so this is
@@ -205,7 +205,7 @@ Public Class SettingsManagerClient
             Return myret
         Catch ex As Exception
             ' Counts this instance's failures.
-            errcount += CType(1, Int16)
+            errcount += 1
             If netstream IsNot Nothing Then netstream.Close()
             tcpclient.Close()
             m_strLastError = ex.ToString()
@@ -222,12 +222,12 @@ Public Class SettingsManagerClient
         Dim port As Integer
         Dim request As HttpWebRequest
         Dim _Reader As StreamReader = Nothing
-        Dim witer As StreamWriter
+        Dim writer As StreamWriter
         Dim gotresponse As HttpWebResponse = Nothing
         Dim s As String
         Try
             request = Nothing
-            s = XMLRequest.InnerXml.ToString
+            s = XMLRequest.InnerXml
             ipaddress = Global_Settings.StoredData.CurrentServer
             port = Global_Settings.StoredData.CurrentServerport
             Dim u As New Uri("http://" & ipaddress & ":" & port.ToString)
@@ -241,9 +241,9 @@ Public Class SettingsManagerClient
             request.Timeout = 2000
             request.ContentLength = Encoding.UTF8.GetByteCount(s)
 
-            witer = New StreamWriter(request.GetRequestStream())
-            witer.Write(s)
-            witer.Close()
+            writer = New StreamWriter(request.GetRequestStream())
+            writer.Write(s)
+            writer.Close()
             gotresponse = DirectCast(request.GetResponse(), HttpWebResponse)
 
             _Reader = New StreamReader(gotresponse.GetResponseStream())
@@ -256,7 +256,7 @@ Public Class SettingsManagerClient
             gotresponse.Close()
             Return True
         Catch ex As Exception
-            errcount += CType(1, Int16)
+            errcount += 1
             Console.Write(ex.Message)
             m_strLastError = ex.ToString()
             If _Reader IsNot Nothing Then _Reader.Close()
@@ -312,8 +312,6 @@ Public Class SettingsManagerClient
     ''' <param name="varValue"></param>
     ''' <remarks></remarks>
     Public Function AddParameter(ByVal varMethod As String, ByVal varMethodName As String, Optional ByVal varValue As String = "") As Boolean
-        Dim ISsuccessful As Boolean
-
         Me.MethodName = varMethodName
         Me.Method = varMethod
         If Not varValue = "" Then
@@ -324,8 +322,7 @@ Public Class SettingsManagerClient
             Me.ParamValue = String.Empty
         End If
         Me.create_RequestXML()
-        ISsuccessful = True
-        Return ISsuccessful
+        Return True
     End Function
     ''' <summary>
     ''' param must be a complete XML document string; malformed text makes LoadXml throw
@@ -346,7 +343,6 @@ Public Class SettingsManagerClient
         Dim returnvalue As String = String.Empty
         Dim tmpxml As XmlDocument
         Dim items As XmlNodeList
-        tmpxml = New XmlDocument
         tmpxml = Me.XMLResponse
         items = tmpxml.SelectNodes("//*[text() !='']")
         For Each node As XmlNode In items
