@@ -58,7 +58,7 @@ Public Class SpecialFolders
         Get
             ' The buffer is MAX_PATH (260) characters; the API writes a NUL-terminated path into
             ' it, and the text is cut at the first NUL.
-            Dim sPath As String = New String(CType(" ", Char), MAX_PATH), ITidl As IntPtr
+            Dim sPath As String = New String(" "c, MAX_PATH), ITidl As IntPtr
             ' ORs in CSIDL_FLAG_CREATE, so CommonAppData &H23 becomes &H8023 and the shell creates
             ' the folder if it is missing.
             If ForceCreate Then : Folder_ = Folder_ Or CType(CSIDL_FLAG_CREATE, ShellSpecialFolder) : End If
@@ -66,17 +66,17 @@ Public Class SpecialFolders
                 ' The shell allocated the item list, so it is freed before the path is returned.
                 Dim Found As Integer = SHGetPathFromIDList(ITidl, sPath)
                 Marshal.FreeCoTaskMem(ITidl)
-                If Found <> 0 Then Return sPath.Substring(0, sPath.IndexOf(CChar(ChrW(0))))
+                If Found <> 0 Then Return sPath.Substring(0, sPath.IndexOf(ChrW(0)))
             Else
                 Dim FileLibrary As String = "shfolder.dll"
                 Dim hFileLibHandle As IntPtr = LoadLibrary(FileLibrary)
                 If Not hFileLibHandle.Equals(IntPtr.Zero) Then
                     Dim RetVal As Integer = SHGetFolderPath(IntPtr.Zero, Folder_, IntPtr.Zero, 0, sPath)
                     FreeLibrary(hFileLibHandle)
-                    If RetVal = 0 Then
-                        Dim TruncPos As Integer = sPath.IndexOf(CChar(ChrW(0)))
+                    If RetVal = S_OK Then
+                        Dim TruncPos As Integer = sPath.IndexOf(ChrW(0))
                         If TruncPos > -1 Then Return sPath.Substring(0, TruncPos)
-                        Return (sPath)
+                        Return sPath
                     End If
                 End If
             End If
