@@ -19,19 +19,19 @@ Partial Public Class EmpfangeneFaxe
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
 
 
-        Dim xmlsettingsfilepath As String = System.String.Concat(Global_Settings._app_path, "\VisendoFaxServer.xml")
-        If (System.IO.File.Exists(xmlsettingsfilepath)) Then
+        Dim xmlsettingsfilepath As String = Global_Settings._app_path & "\VisendoFaxServer.xml"
+        If System.IO.File.Exists(xmlsettingsfilepath) Then
             GridView1.Visible = False
             Dim xmlserversettings As New System.Xml.XmlDocument
             Dim settings As New TelleVan.cSettingsGlobal
             Try
                 xmlserversettings.Load(xmlsettingsfilepath)
-                If (Not (IsNothing(xmlserversettings))) Then
+                If Not IsNothing(xmlserversettings) Then
                     settings.loadsettings(xmlserversettings)
                 End If
             Catch exp As System.Exception
 
-                Response.Write((exp.ToString + xmlsettingsfilepath))
+                Response.Write(exp.ToString & xmlsettingsfilepath)
             Finally
 
             End Try
@@ -63,10 +63,10 @@ Partial Public Class EmpfangeneFaxe
                         NoEntriesForUser()
                         GridView1.Visible = True
 
-                        GoTo lbl1
+                        Exit Sub
                     End If
                     Try
-                        Me.GVSendFaxes.DataSource = (Me.Access_SentFaxes)
+                        Me.GVSendFaxes.DataSource = Me.Access_SentFaxes
                         Me.GVSendFaxes.DataBind()
 
                     Catch exp As System.Exception
@@ -80,7 +80,7 @@ Partial Public Class EmpfangeneFaxe
                     Dim cn As New System.Data.SqlClient.SqlConnection
 
                     Try
-                        cn = New System.Data.SqlClient.SqlConnection(("server=" + (settings.SQLServerName + (";Initial Catalog=" + (settings.Database + (";User ID=" + (settings.SQLServerUser + (";Password=" + settings.SQLServerPassword))))))))
+                        cn = New System.Data.SqlClient.SqlConnection("server=" & settings.SQLServerName & ";Initial Catalog=" & settings.Database & ";User ID=" & settings.SQLServerUser & ";Password=" & settings.SQLServerPassword)
 
                         Dim cSentFax As New System.Data.DataSet
                         If group1 <> String.Empty Then
@@ -103,14 +103,14 @@ Partial Public Class EmpfangeneFaxe
                         cmd.Connection = cn
                         da = New System.Data.SqlClient.SqlDataAdapter(cmd)
                         da.Fill(cSentFax)
-                        Me.GVSendFaxes.DataSource = (cSentFax)
+                        Me.GVSendFaxes.DataSource = cSentFax
                         Me.GVSendFaxes.DataBind()
 
                     Catch exp As System.Exception
                         lblerror.Text = exp.Message
                         lblerror.Visible = True
                     Finally
-                        If Not (IsNothing(cn)) Then
+                        If Not IsNothing(cn) Then
                             cn.Close()
                         End If
 
@@ -118,7 +118,7 @@ Partial Public Class EmpfangeneFaxe
 
             End Select
 
-            If (GVSendFaxes.Rows.Count = 0) Then
+            If GVSendFaxes.Rows.Count = 0 Then
                 createemptytable()
                 GridView1.Visible = True
             Else
@@ -129,7 +129,6 @@ Partial Public Class EmpfangeneFaxe
             createemptytable()
             GridView1.Visible = True
         End If
-lbl1:
     End Sub
 
     Sub createemptytable()
