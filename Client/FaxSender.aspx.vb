@@ -94,8 +94,8 @@ Partial Class FaxSender
             ' The extension is the text after the last dot, so "scan.Final.PDF" gives "PDF", which
             ' is lowercased to "pdf" only for the check below. A name without a dot yields the
             ' whole name.
-            Dim x As String() = fName.Split(".")
-            Dim FileName As String = x(UBound(x))
+            Dim nameParts As String() = fName.Split(".")
+            Dim FileName As String = nameParts(UBound(nameParts))
             Dim extension As String = FileName.ToLower
 
             ' Only these extensions go on. Any other shows lblExtension and returns before any fax
@@ -165,13 +165,13 @@ Partial Class FaxSender
                         ' threw.
                         Try
                             ' VERBINDUNG INITIALISIEREN
-                            fax.InitConnection(x(UBound(x)), Sender, txtTime.Text)
+                            fax.InitConnection(nameParts(UBound(nameParts)), Sender, txtTime.Text)
 
                             ' DATEI ÜBERGEBEN
                             fax.SendFile(FLFileUpload.FileBytes)
 
                             ' FAX SENDEN
-                            fax.Send(FaxNumber, txtAddress.Text, Sender, Me.txtTime.Text, CInt(txtAmount.Text), x(UBound(x)))
+                            fax.Send(FaxNumber, txtAddress.Text, Sender, Me.txtTime.Text, CInt(txtAmount.Text), nameParts(UBound(nameParts)))
 
 
                         Catch ex As Exception
@@ -205,13 +205,13 @@ Partial Class FaxSender
                 fax1 = New CFaxServer
                 Try
                     ' VERBINDUNG INITIALISIEREN
-                    fax1.InitConnection(x(UBound(x)), Sender, txtTime.Text)
+                    fax1.InitConnection(nameParts(UBound(nameParts)), Sender, txtTime.Text)
 
                     ' DATEI ÜBERGEBEN
                     fax1.SendFile(FLFileUpload.FileBytes)
 
                     ' FAX SENDEN
-                    fax1.Send(FaxNumber, txtAddress.Text, Sender, txtTime.Text, CInt(txtAmount.Text), x(UBound(x)))
+                    fax1.Send(FaxNumber, txtAddress.Text, Sender, txtTime.Text, CInt(txtAmount.Text), nameParts(UBound(nameParts)))
 
                 Catch ex As Exception
                     If ex.Message = Me.lblerror.Text Then
