@@ -229,11 +229,11 @@ Partial Public Class Server
     Protected Sub Menu1_MenuItemClick(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.MenuEventArgs) Handles Menu1.MenuItemClick
 
         Dim index As String = e.Item.Value
-        If index = CStr(0) Then
+        If index = "0" Then
 
             MultiView1.ActiveViewIndex = 0
 
-        ElseIf index = CStr(1) Then
+        ElseIf index = "1" Then
 
             loadServerlist()
             MultiView1.ActiveViewIndex = 1
@@ -253,8 +253,7 @@ Partial Public Class Server
                 Global_Settings.StoredData.CurrentServerport = CInt(Zeile.Cells(2).Text)
             Else
 
-                Dim Deactivationcheck As New CheckBox
-                Deactivationcheck = CType(Zeile.Cells(0).FindControl("Checkbox1"), CheckBox)
+                Dim Deactivationcheck As CheckBox = CType(Zeile.Cells(0).FindControl("Checkbox1"), CheckBox)
                 Deactivationcheck.Checked = False
 
             End If
@@ -273,34 +272,34 @@ Partial Public Class Server
         Dim Button As ImageButton = sender
 
         Dim xmlDoc As XmlDocument
-        Dim XmldecNode As XmlNode
-        Dim XmlNode1 As XmlNode
-        Dim xmlAttributeName As XmlAttribute
+        Dim rootNode As XmlNode
+        Dim computerNode As XmlNode
+        Dim attribute As XmlAttribute
 
         xmlDoc = New XmlDocument
-        XmldecNode = xmlDoc.CreateNode(XmlNodeType.Element, "", "VisendoFax", "")
+        rootNode = xmlDoc.CreateNode(XmlNodeType.Element, "", "VisendoFax", "")
 
         For Each Zeile As GridViewRow In GVServers.Rows
 
             If Zeile.FindControl("ImageButton1").UniqueID <> Button.UniqueID Then
 
-                XmlNode1 = xmlDoc.CreateNode(XmlNodeType.Element, "", "Computers", "")
+                computerNode = xmlDoc.CreateNode(XmlNodeType.Element, "", "Computers", "")
 
-                xmlAttributeName = xmlDoc.CreateNode(XmlNodeType.Attribute, "", "name", "")
-                xmlAttributeName.Value = Zeile.Cells(1).Text
-                xmlAttributeName = XmlNode1.Attributes.Append(xmlAttributeName)
+                attribute = xmlDoc.CreateNode(XmlNodeType.Attribute, "", "name", "")
+                attribute.Value = Zeile.Cells(1).Text
+                attribute = computerNode.Attributes.Append(attribute)
 
-                xmlAttributeName = xmlDoc.CreateNode(XmlNodeType.Attribute, "", "port", "")
-                xmlAttributeName.Value = Zeile.Cells(2).Text
-                xmlAttributeName = XmlNode1.Attributes.Append(xmlAttributeName)
+                attribute = xmlDoc.CreateNode(XmlNodeType.Attribute, "", "port", "")
+                attribute.Value = Zeile.Cells(2).Text
+                attribute = computerNode.Attributes.Append(attribute)
 
-                XmldecNode.AppendChild(XmlNode1)
+                rootNode.AppendChild(computerNode)
 
             End If
 
         Next
 
-        xmlDoc.AppendChild(XmldecNode)
+        xmlDoc.AppendChild(rootNode)
         xmlDoc.Save(_computersxml)
         loadServerlist()
 
@@ -360,7 +359,7 @@ Partial Public Class Server
 
     Private Function GetServiceStatus(ByVal MachineName As String) As ServiceControllerStatus
         _CurrentService.Refresh()
-        Return CType(_CurrentService.Status, ServiceControllerStatus)
+        Return _CurrentService.Status
     End Function
 
 
