@@ -45,21 +45,10 @@ Partial Class Hardware
             Session("CurrentDeviceCollection") = CurrentDeviceCollection
 
 
-            Dim m1 As New Menu
-
-            m1 = Menu1
-
-
-            Dim mi As MenuItemCollection
-
-            mi = m1.Items
-
             ' The value "2" becomes MultiView1.ActiveViewIndex in Menu1_MenuItemClick, so this
             ' item opens the active-device view. It is added only on the first load, so postbacks
             ' do not add it again.
-            mi.Add(New MenuItem("Neu laden", "2", "", ""))
-
-            mi = Nothing
+            Menu1.Items.Add(New MenuItem("Neu laden", "2", "", ""))
 
             Call CreateDeviceList()
 

@@ -72,7 +72,7 @@ Partial Class Warteschlange
     ''' of such a file is one job record.
     ''' </summary>
     Public Sub FuelleGV()
-        Dim path7 As String = Global_Settings._app_path + "\jobs"
+        Dim jobsPath As String = Global_Settings._app_path + "\jobs"
         ds.Tables.Clear()
         table = New DataTable
         Dim dc As New DataColumn
@@ -105,13 +105,13 @@ Partial Class Warteschlange
         Dim newRow As DataRow
         ds.Tables.Add(table)
 
-        If Not System.IO.Directory.Exists(path7) Then
+        If Not System.IO.Directory.Exists(jobsPath) Then
             newRow = table.NewRow
             newRow = setemptyrow(newRow)
             ds.Tables(0).Rows.Add(newRow)
         Else
             Dim LogExists As Boolean = False
-            Dim arrFiles() As String = System.IO.Directory.GetFiles(path7)
+            Dim arrFiles() As String = System.IO.Directory.GetFiles(jobsPath)
             Dim strlist As String
             For Each strlist In arrFiles
                 ' EndsWith is case-sensitive here, so files ending in ".job" or ".JOB" are not
@@ -121,11 +121,11 @@ Partial Class Warteschlange
                     Dim logparts As String()
                     'read logfile
                     Dim logpath As String = strlist
-                    Dim line As String = " "
+                    Dim delimiter As String = " "
                     Dim parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(logpath)
                     Try
                         ' Fields are split on a single space.
-                        parser.SetDelimiters(line)
+                        parser.SetDelimiters(delimiter)
 
                         Do While parser.EndOfData = False
                             logparts = parser.ReadFields()
@@ -214,17 +214,17 @@ Partial Class Warteschlange
     Protected Sub ImageButton1_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs)
 
         Dim imgb As ImageButton = DirectCast(sender, ImageButton)
-        Dim path7 As String
+        Dim filePath As String
         Dim root As String = Request.PhysicalApplicationPath
         Dim jobsDir As String = System.IO.Path.GetFullPath(root + "..\jobs\")
-        path7 = System.IO.Path.GetFullPath(jobsDir + imgb.ToolTip.ToString())
+        filePath = System.IO.Path.GetFullPath(jobsDir + imgb.ToolTip)
         ' GetFullPath has already resolved any "..", so this prefix test keeps the file inside
         ' jobsDir. The trailing backslash keeps "jobs2\x" from matching "jobs\". A path outside it
         ' returns without writing a response.
-        If Not path7.StartsWith(jobsDir, StringComparison.OrdinalIgnoreCase) Then
+        If Not filePath.StartsWith(jobsDir, StringComparison.OrdinalIgnoreCase) Then
             Return
         End If
-        Dim file As System.IO.FileInfo = New System.IO.FileInfo(path7)
+        Dim file As System.IO.FileInfo = New System.IO.FileInfo(filePath)
 
         ' Clear drops the buffered page markup so only the file bytes are sent.
         Response.Clear()
