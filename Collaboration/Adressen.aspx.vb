@@ -242,13 +242,12 @@ Partial Public Class Adressen
     ''' <remarks></remarks>
     Protected Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim SBCheckedFaxNr As StringBuilder = New StringBuilder
-        Dim buf As CheckBox
+        Dim rowCheckBox As CheckBox
         For Each row As GridViewRow In GVAdresses.Rows
-            buf = New CheckBox
-            buf = DirectCast(row.FindControl("CheckBox1"), CheckBox)
+            rowCheckBox = DirectCast(row.FindControl("CheckBox1"), CheckBox)
             ' "&nbsp;" is what GridView renders for an empty cell, so such rows are skipped like
             ' empty ones.
-            If buf.Checked AndAlso row.Cells(4).Text <> String.Empty AndAlso row.Cells(4).Text <> "&nbsp;" Then
+            If rowCheckBox.Checked AndAlso row.Cells(4).Text <> String.Empty AndAlso row.Cells(4).Text <> "&nbsp;" Then
                 ' Numbers are joined with semicolons. Example: two checked rows give "123;456".
                 If SBCheckedFaxNr.ToString <> String.Empty Then SBCheckedFaxNr.Append(";")
                 SBCheckedFaxNr.Append(row.Cells(4).Text)

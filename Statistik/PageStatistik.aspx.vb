@@ -12,7 +12,6 @@ Partial Class cPageStatistik
 
 
         Dim column As DataColumn = New DataColumn()
-        column = New DataColumn()
         column.ColumnName = "Color"
         table.Columns.Add(column)
 
@@ -20,7 +19,6 @@ Partial Class cPageStatistik
         column.ColumnName = "Amount"
         table.Columns.Add(column)
 
-        Dim bResult As Boolean = False
         Dim dr As DataRow
         dr = table.NewRow
         dr(0) = "#FFFFFF"
@@ -81,7 +79,7 @@ Partial Class cPageStatistik
             For Each xNode As Xml.XmlNode In xNodeCA
                 ' One REASON can name several filters separated by ";", so a single mail can add
                 ' to more than one counter.
-                For Each Part As String In xNode.Attributes("REASON").InnerText.ToString.Split(";")
+                For Each Part As String In xNode.Attributes("REASON").InnerText.Split(";")
 
                     ' Empty parts from doubled or trailing separators are skipped here, but a part
                     ' of only spaces passes and is counted as others after trimming.
@@ -135,7 +133,6 @@ Partial Class cPageStatistik
 
             Dim column As DataColumn = New DataColumn()
 
-            column = New DataColumn()
             column.ColumnName = "Kategorie"
             table.Columns.Add(column)
 

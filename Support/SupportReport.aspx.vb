@@ -6,15 +6,14 @@ Partial Class SupportReport
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If (Not Page.IsPostBack) Then
             ' A new GUID each time, so every report carries its own SupportID.
-            Dim t1$ = Guid.NewGuid().ToString
-            Me.txtSupportID.Text = t1
+            Me.txtSupportID.Text = Guid.NewGuid().ToString
         End If
     End Sub
 
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim st$ = "SupportID: " & Me.txtSupportID.Text & vbNewLine
-        st &= "Datum & Zeit des Fehlers: " & Me.txtZeit.Text & vbNewLine & vbNewLine
+        Dim reportText$ = "SupportID: " & Me.txtSupportID.Text & vbNewLine
+        reportText &= "Datum & Zeit des Fehlers: " & Me.txtZeit.Text & vbNewLine & vbNewLine
 
         Dim doc As New Xml.XmlDocument
         Dim c_settingsGlobal As New cSettingsGlobal
@@ -43,15 +42,15 @@ Partial Class SupportReport
             End Select
             Dim c_settingssender As New cSettingsSender
             c_settingssender.loadSettings(doc)
-            st &= "Logging-Level Detail: " & JournalLogAusgabeLevel & vbNewLine
+            reportText &= "Logging-Level Detail: " & JournalLogAusgabeLevel & vbNewLine
 
-            st &= "Fehlerbeschreibung:" & vbNewLine & vbNewLine
-            st &= Me.txtMessagetext.Text
+            reportText &= "Fehlerbeschreibung:" & vbNewLine & vbNewLine
+            reportText &= Me.txtMessagetext.Text
 
             Dim sendfrom$ = String.Empty
             If Not (Me.txtfrom.Text = "") Then sendfrom = Me.txtfrom.Text
 
-            Dim mm As New Net.Mail.MailMessage(sendfrom, "support@faxvendor.example", "FaxServer2007 Support Report", st)
+            Dim mm As New Net.Mail.MailMessage(sendfrom, "support@faxvendor.example", "FaxServer2007 Support Report", reportText)
             Dim smtp As New Net.Mail.SmtpClient(c_settingssender.SMTPName, c_settingssender.SMTPPort)
 
             ' An older Support.zip is deleted before zipping; if the delete fails, the error is
