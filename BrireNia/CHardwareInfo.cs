@@ -9,13 +9,13 @@ namespace BrireNia
 		public int GetNrISDNDevices() { return m_RealIsdnCtrls; }
 		public bool ISDNAvailable() { return m_bUseISDN; }
 
-		public string[] GetDeviceExtInfo(int m_nDeviceID)
+		public string[] GetDeviceExtInfo(int nDeviceID)
 		{
 			// Valid IDs run from 0 to Length-1. Any other ID, negative ones included, returns null
 			// rather than throwing.
-			if(m_nDeviceID>-1 && m_nDeviceID+1<= DeviceInfoList.Length)
+			if(nDeviceID>-1 && nDeviceID+1<= DeviceInfoList.Length)
 			{
-				return ((DeviceInfo) DeviceInfoList.GetValue(m_nDeviceID)).sExtendedInfo;
+				return ((DeviceInfo) DeviceInfoList.GetValue(nDeviceID)).sExtendedInfo;
 			}
 			return null;
 		}
@@ -36,7 +36,7 @@ namespace BrireNia
 		public void Dispose()
 		{
 			Dispose(true);
-			// Verhindert, daﬂ die Objektbereinigung GC (Garbage Collection) den Destruktor aufruft, da er nicht mehr
+			// Verhindert, daß die Objektbereinigung GC (Garbage Collection) den Destruktor aufruft, da er nicht mehr
 			// gebraucht wird.
 			GC.SuppressFinalize(this);
 		}
